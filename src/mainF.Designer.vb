@@ -1,0 +1,71 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class mainF
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents menuMS As System.Windows.Forms.MenuStrip
+    Friend WithEvents jobM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
+    Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.menuMS = New System.Windows.Forms.MenuStrip
+        Me.jobM = New System.Windows.Forms.ToolStripMenuItem
+        Me.endM = New System.Windows.Forms.ToolStripMenuItem
+        Me.guideSS = New System.Windows.Forms.StatusStrip
+        Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
+        Me.menuMS.SuspendLayout()
+        Me.guideSS.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'menuMS
+        '
+        Me.menuMS.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.jobM})
+        Me.menuMS.Name = "menuMS"
+        '
+        'jobM
+        '
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.Name = "jobM"
+        Me.jobM.Text = "業務"
+        '
+        'endM
+        '
+        Me.endM.Name = "endM"
+        Me.endM.Text = "終了"
+        '
+        'guideSS
+        '
+        Me.guideSS.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.guideL})
+        Me.guideSS.Name = "guideSS"
+        '
+        'guideL
+        '
+        Me.guideL.Name = "guideL"
+        '
+        'mainF
+        '
+        Me.ClientSize = New System.Drawing.Size(640, 400)
+        Me.Controls.Add(Me.guideSS)
+        Me.Controls.Add(Me.menuMS)
+        Me.MainMenuStrip = Me.menuMS
+        Me.Name = "mainF"
+        Me.Text = "調剤支援v16"
+        Me.menuMS.ResumeLayout(False)
+        Me.menuMS.PerformLayout()
+        Me.guideSS.ResumeLayout(False)
+        Me.guideSS.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+End Class
