@@ -10,6 +10,15 @@ Partial Module mainB
 	''' "\TaData\Temporary\..." is appended to it.
 	''' </summary>
 	Public SinfoDir As String
+	''' <summary>The program's folder, without a trailing backslash (PrivateB7 reads Private16.dat there).</summary>
+	Public sApplication As String
+	''' <summary>The licence grade (1-4) and its limit date, set by PrivateB7; 0 while unlicensed.</summary>
+	Public Igrade As Integer
+	Public Slimit_date As String
+	''' <summary>True when the licence check refused (set by mainF at load).</summary>
+	Public NoPrivate As Boolean
+	''' <summary>The shared PrintDocument of the label printing.</summary>
+	Public PrinDocu As New System.Drawing.Printing.PrintDocument
 
     'DB履歴データのコピー
     Public Function CopyDbYakureki(ByVal Soldname As String, ByVal Snew_dbfilename As String) As Boolean
