@@ -526,4 +526,79 @@ Partial Module mainB
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A column for MakePrepareDbMain and MAKE_SOUGODATA. Stype is a DataTypeEnum name such as
+    ''' "adVarWChar"; Isize its length. Bzero is Jet's Allow Zero Length (given only to text columns),
+    ''' Bauto makes an autonumber, Bnull lets the column hold Null. B1 and B3 are False at every call.
+    ''' </summary>
+    Public Function ColumnProp(ByVal cat As ADOX.Catalog, ByVal Sname As String, ByVal Stype As String, ByVal Isize As Integer,
+                               ByVal B1 As Boolean, ByVal Bzero As Boolean, ByVal B3 As Boolean, ByVal Bauto As Boolean, ByVal Bnull As Boolean) As ADOX.Column
+        ColumnProp = New ADOX.Column
+        With ColumnProp
+            .Name = Sname
+            .Type = [Enum].Parse(GetType(DataTypeEnum), Stype)
+            .DefinedSize = Isize
+            .ParentCatalog = cat
+            .Properties("AutoIncrement").Value = Bauto
+            .Properties("Jet OLEDB:Allow Zero Length").Value = Bzero
+            If Bnull Then .Attributes = ColumnAttributesEnum.adColNullable
+        End With
+    End Function
+
+    ''' <summary>
+    ''' The primary key on the one column Scolumn, named after it.
+    ''' </summary>
+    Public Function KeyProp(ByVal Scolumn As String) As ADOX.Key
+        KeyProp = New ADOX.Key
+        KeyProp.Name = Scolumn
+        KeyProp.Type = KeyTypeEnum.adKeyPrimary
+        KeyProp.Columns.Append(Scolumn)
+    End Function
+
+    ''' <summary>
+    ''' An index on Scolumn, named after it; Bunique makes it unique (patient, hospital, doctor and
+    ''' department names, and the one-per-consideration CO_ID of hokens and kouhi1s-4s).
+    ''' </summary>
+    Public Function IndexProp(ByVal Scolumn As String, ByVal Bunique As Boolean) As ADOX.Index
+        IndexProp = New ADOX.Index
+        IndexProp.Name = Scolumn
+        IndexProp.Unique = Bunique
+        IndexProp.Columns.Append(Scolumn)
+    End Function
+
+    ''' <summary>
+    ''' The relation Sname from Scolumn of this table to SrelColumn of SrelTable. Stype is a
+    ''' KeyTypeEnum name ("adKeyForeign"). BupCascade and BdelCascade carry changes and deletions
+    ''' of the related row on to this table (UpdateRule / DeleteRule adRICascade).
+    ''' </summary>
+    Public Function RelatProp(ByVal Sname As String, ByVal SrelTable As String, ByVal Stype As String, ByVal BupCascade As Boolean,
+                              ByVal BdelCascade As Boolean, ByVal Scolumn As String, ByVal SrelColumn As String) As ADOX.Key
+        RelatProp = New ADOX.Key
+        With RelatProp
+            .Name = Sname
+            .Type = [Enum].Parse(GetType(KeyTypeEnum), Stype)
+            .RelatedTable = SrelTable
+            If BupCascade Then .UpdateRule = RuleEnum.adRICascade
+            If BdelCascade Then .DeleteRule = RuleEnum.adRICascade
+            .Columns.Append(Scolumn)
+            .Columns(Scolumn).RelatedColumn = SrelColumn
+        End With
+    End Function
+
+    ''' <summary>
+    ''' True when Stable already has a row whose Scolumn equals Svalue (CopyDbMain renames a hospital
+    ''' or doctor whose name would clash with the unique name index).
+    ''' </summary>
+    Public Function SameData_useDB(ByVal con As OleDb.OleDbConnection, ByVal Stable As String, ByVal Scolumn As String, ByVal Svalue As String) As Boolean
+        Dim cmd As New OleDb.OleDbCommand
+        Dim dr As OleDb.OleDbDataReader
+        cmd.Connection = con
+        cmd.CommandText = "SELECT * FROM " & Stable & " WHERE " & Scolumn & "=?"
+        cmd.Parameters.AddWithValue("@" & Scolumn, Svalue)
+        dr = cmd.ExecuteReader
+        SameData_useDB = dr.HasRows
+        dr.Close()
+        cmd.Dispose()
+    End Function
 End Module
