@@ -25,7 +25,9 @@ Module GuideB7
         Dim guideCON As OleDb.OleDbConnection = mainB.OpenNewGuideCON()
         Dim Stext As String = ""
         If guideCON.State = ConnectionState.Open Then
-            Dim cmd As New OleDb.OleDbCommand("SELECT G_text FROM guides WHERE G_key = ? AND G_no = ?", guideCON)
+            Dim cmd As New OleDb.OleDbCommand
+            cmd.Connection = guideCON
+            cmd.CommandText = "SELECT G_text FROM guides WHERE G_key = ? AND G_no = ?"
             cmd.Parameters.AddWithValue("?", Skey)
             cmd.Parameters.AddWithValue("?", Ino)
             Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader()
