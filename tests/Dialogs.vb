@@ -1,0 +1,40 @@
+' Answers the modal dialogs (MsgBox, InputBox) that a job shows, in order, and keeps their texts.
+Public Module Dialogs
+    Public Shown As New List(Of String)
+    Private answers As New Queue(Of String)
+    Private WithEvents tick As New Timer With {.Interval = 50}
+
+    ''' <summary>Queues answers: a button's result name (Yes, No, OK, Cancel) or, for an InputBox, the text to enter.</summary>
+    Public Sub Answer(ParamArray Sanswers() As String)
+        Shown.Clear()
+        answers.Clear()
+        For Each s As String In Sanswers
+            answers.Enqueue(s)
+        Next
+        tick.Start()
+    End Sub
+
+    Private Sub tick_Tick(sender As Object, e As EventArgs) Handles tick.Tick
+        For Each frm As Form In Application.OpenForms
+            If Not frm.Modal OrElse TypeOf frm Is mainF Then Continue For
+            Dim Sanswer As String = If(answers.Count > 0, answers.Dequeue(), "OK")
+            Shown.Add(DialogText(frm))
+            Dim box As TextBox = AllControls(frm).OfType(Of TextBox)().FirstOrDefault()
+            Dim Sresult As String = Sanswer
+            If box IsNot Nothing Then box.Text = Sanswer : Sresult = "OK"
+            Dim btn As Button = AllControls(frm).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult.ToString() = Sresult)
+            If btn IsNot Nothing Then btn.PerformClick() Else frm.DialogResult = [Enum].Parse(GetType(DialogResult), Sresult)
+            Exit For
+        Next
+    End Sub
+
+    Private Function DialogText(frm As Form) As String
+        Dim fld = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fld IsNot Nothing Then Return CStr(fld.GetValue(frm))
+        Return String.Join(" ", AllControls(frm).OfType(Of Label)().Select(Function(l) l.Text))
+    End Function
+
+    Private Function AllControls(ctl As Control) As IEnumerable(Of Control)
+        Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+End Module
