@@ -167,6 +167,54 @@ RIREKISTART:
         Return Iclose
     End Function
     ''' <summary>
+    ''' Reads the rows after Istart up to Iend under the group held in level Icla into
+    ''' SlevelPreData(row, Iloop, Iid), as oqsB.XML_yomi does for replies: a leaf ("-" in column 9)
+    ''' of the current level is cut out of its text, a nested group opens the level below its
+    ''' parent, and a ConversionPharmaceuticalCode goes to XmlReadCPC (with attributes into
+    ''' SconversionChPharmaData, without into SconversionPharmaData). Returns Iend, or the row at
+    ''' which no level from Icla on has elements left, so ReadPreXml resumes there.
+    ''' </summary>
+    Private Function XML_PREyomi(ByVal Icla As Integer, ByVal Iid As Integer, ByVal Istart As Integer, ByVal Iend As Integer, ByVal Iloop As Integer) As Integer
+        Dim Ino As Integer, Irow As Integer, I_id As Integer = Icla, Iup As Integer, Zikai As Boolean
+        Dim Stag As String, Sleft As String = "", Sright As String = ""
+        XML_PREyomi = Iend
+        For Ino = Istart + 1 To Iend
+            Stag = SxlmMaster(8, Ino)
+            Irow = Ino
+            If SxlmMaster(13, Ino) = "-" And SxlmMaster(14, Ino) = "-" And SxlmMaster(15, Ino) = "-" Then
+                Iup = CInt(SxlmMaster(18, Ino))
+                If InStr(SlevelYomiPreText(2, Iup), "<" & Stag & ">") > 0 Or InStr(SlevelYomiPreText(2, Iup), "<" & Stag & " ") > 0 Then
+                    I_id = Iup + 1
+                    SlevelYomiPreText(0, I_id) = Format(Ino, "")
+                    SlevelYomiPreText(1, I_id) = Stag
+                    SlevelYomiPreText(2, I_id) = XML_PreReturn(SlevelYomiPreText(2, Iup), Stag, Iid, Ino, Sleft, Sright, Iloop)
+                    SlevelYomiPreText(2, Iup) = Sleft & Sright
+                End If
+            ElseIf Stag = "ConversionPharmaceuticalCode" And InStr(SlevelYomiPreText(2, I_id), "<" & Stag) > 0 Then
+                If InStr(SlevelYomiPreText(2, I_id), "<" & Stag & " ") > 0 Then
+                    SlevelYomiPreText(2, I_id) = XmlReadCPC(SlevelYomiPreText(2, I_id), SconversionChPharmaData, 3, Ino, Iloop)
+                    Ino = Ino + 4
+                Else
+                    SlevelYomiPreText(2, I_id) = XmlReadCPC(SlevelYomiPreText(2, I_id), SconversionPharmaData, 1, Ino, Iloop)
+                    Ino = Ino + 2
+                End If
+            ElseIf SxlmMaster(9, Ino) = "-" And Val(SxlmMaster(18, Ino)) = I_id And (InStr(SlevelYomiPreText(2, I_id), "<" & Stag & ">") > 0 Or InStr(SlevelYomiPreText(2, I_id), "<" & Stag & " ") > 0) Then
+                ' A leaf with attributes fills the attribute rows too and moves Ino past them.
+                SlevelPreData(Irow, Iloop, Iid) = XML_PreReturn(SlevelYomiPreText(2, I_id), Stag, Iid, Ino, Sleft, Sright, Iloop)
+                SlevelYomiPreText(2, I_id) = Sleft & Sright
+            End If
+            XML_Kaisou_Down(SlevelYomiPreText(2, I_id), I_id, Icla)
+            Zikai = False
+            For Iup = Icla To I_id
+                If InStr(SlevelYomiPreText(2, Iup), "</") > 0 Then Zikai = True
+            Next
+            If Zikai = False Then
+                XML_PREyomi = Ino
+                Exit For
+            End If
+        Next
+    End Function
+    ''' <summary>
     ''' Walks I_id down toward I_cl while that level's text has neither "&lt;/" nor "/&gt;". Returns
     ''' True only if it moved.
     ''' </summary>

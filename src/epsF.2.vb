@@ -432,7 +432,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir11_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir13_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 

@@ -22,6 +22,7 @@ Partial Class mainF
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents epsM, QRcodeM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
 
@@ -38,6 +39,8 @@ Partial Class mainF
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
+        Me.epsM = New System.Windows.Forms.ToolStripMenuItem
+        Me.QRcodeM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
         Me.menuMS.SuspendLayout()
@@ -51,9 +54,16 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.epsM, Me.QRcodeM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'epsM, QRcodeM
+        '
+        Me.epsM.Name = "epsM"
+        Me.epsM.Text = "電子処方箋"
+        Me.QRcodeM.Name = "QRcodeM"
+        Me.QRcodeM.Text = "処方箋QRコード入力"
         '
         'endM
         '

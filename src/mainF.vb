@@ -44,6 +44,16 @@ Public Class mainF
         MsgBox(sender.Text & "が終了しました。")
     End Sub
 
+    ''' <summary>The electronic prescription screen (epsF): requests out, replies in, as files.</summary>
+    Private Sub epsM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles epsM.Click
+        epsF.Show()
+    End Sub
+
+    ''' <summary>The QR input screen; epsF calls this too before it puts a prescription in qrT.</summary>
+    Public Sub QRcodeM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles QRcodeM.Click
+        PrescriptionF.Show()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
