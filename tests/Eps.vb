@@ -148,7 +148,7 @@ Public Class EpsTests
                      {"version", "PrescriptionId", "Name", "kana", "Birthdate", "DrugName", "Quantity", "PrescriptionSign"}.Select(Function(s) Cell(F.eps2DGV, s, 0)))
         Assert.Equal("ムコスタ錠100mg 3", Cell(F.eps2DGV, "DrugName", 1) & " " & Cell(F.eps2DGV, "Quantity", 1))
         Assert.Equal(Sqr, Cell(F.eps2DGV, "PrescriptionDocument", 0))
-        Assert.Equal(Sqr.Replace(vbLf, vbCrLf), My.MyProject.Forms.PrescriptionF.qrT.Text)
+        Assert.Equal(Sqr.Replace(vbLf, vbCrLf), 調剤支援v16.My.MyProject.Forms.PrescriptionF.qrT.Text)
         Assert.Contains("Dispensing検証成功", Dialogs.Shown)
         ' The dispensing results of DIM01, DIM03 and DIM12 decode the same way, into DispPrescription.dat.
         For Each O As String() In {({"DIM01", "調剤結果", "DispensingResult"}), ({"DIM03", "調剤結果", "DispensingResult"}), ({"DIM12", "保管調剤結果", "StoredDispensingResult"})}
