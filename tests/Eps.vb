@@ -30,10 +30,15 @@ Public Class EpsTests
         frm.epsM.PerformClick()
         Application.DoEvents()
         Dim F As epsF = epsF.FormInstance
-        F.cust_eps_nameCO0.Text = "山田花子"
-        F.cust_eps_nameCO0.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.cust_eps_nameCO0, {New KeyPressEventArgs(ChrW(13))})
+        Enter(F.cust_eps_nameCO0, "山田花子")
         Return F
     End Function
+
+    ' Types Stext in a patient box and presses Enter (one hit is chosen at once).
+    Private Shared Sub Enter(ByVal Obox As ComboBox, ByVal Stext As String)
+        Obox.Text = Stext
+        Obox.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Obox, {New KeyPressEventArgs(ChrW(13))})
+    End Sub
 
     Private Sub Click(ByVal F As epsF, ByVal Sbutton As String)
         CType(CallByName(F, Sbutton, CallType.Get), Button).PerformClick()
@@ -75,8 +80,7 @@ Public Class EpsTests
     <Fact>
     Public Sub EachRequestKindIsWrittenWithItsFields()
         Dim frm As mainF = TestStart.MainForm()
-        frm.cons_custCO0.SelectedIndex = frm.cons_custCO0.Items.IndexOf("山田花子")
-        frm.cons_custCO0.GetType().GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.cons_custCO0, {EventArgs.Empty})
+        Enter(frm.cons_custCO0, "山田花子")
         Dim F As epsF = OpenEps()
         Dim Sinsu As String = "<InsurerNumber>06139999</InsurerNumber><InsuredCardSymbol>AB</InsuredCardSymbol><InsuredIdentificationNumber>777</InsuredIdentificationNumber><InsuredBranchNumber>02</InsuredBranchNumber>"
         Dim Sbody As New Dictionary(Of String, String) From {
