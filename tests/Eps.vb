@@ -151,7 +151,7 @@ Public Class EpsTests
         Assert.Equal({"1.0", "P0001", "山田花子", "ﾔﾏﾀﾞﾊﾅｺ", "19500401", "アムロジピン錠5mg", "1", "c2ln"},
                      {"version", "PrescriptionId", "Name", "kana", "Birthdate", "DrugName", "Quantity", "PrescriptionSign"}.Select(Function(s) Cell(F.eps2DGV, s, 0)))
         Assert.Equal("ムコスタ錠100mg 3", Cell(F.eps2DGV, "DrugName", 1) & " " & Cell(F.eps2DGV, "Quantity", 1))
-        Assert.Equal(Sqr, Cell(F.eps2DGV, "PrescriptionDocument", 0))
+        Assert.Equal(Sqr.Replace(vbLf, vbCrLf), Cell(F.eps2DGV, "PrescriptionDocument", 0))
         Assert.Equal(Sqr.Replace(vbLf, vbCrLf), 調剤支援v16.My.MyProject.Forms.PrescriptionF.qrT.Text)
         Assert.Contains("Dispensing検証成功", Dialogs.Shown)
         ' The dispensing results of DIM01, DIM03 and DIM12 decode the same way, into DispPrescription.dat.
@@ -169,11 +169,11 @@ Public Class EpsTests
     Public Sub ReadPreXmlReadsAttributesAndNesting()
         Dim Smaster As String = Path.Combine(Sout, "pre.dat")
         File.WriteAllLines(Smaster, {"No,L1,L2,L3,L4,L5,L6,L7,Tag,Attr,,,,Group,Group,Group",
-            "0,1,0,0,0,0,0,0,Rx,-,,,,-,-,-", "1,1,0,0,0,0,0,0,ver,@ver,,,,,,", "2,1,1,0,0,0,0,0,Rp,-,,,,-,-,-",
-            "3,1,1,1,0,0,0,0,Usage,-,,,,,,", "4,1,1,2,0,0,0,0,Drug,-,,,,-,-,-", "5,1,1,2,0,0,0,0,code,@code,,,,,,",
-            "6,1,1,2,1,0,0,0,DrugName,-,,,,,,", "7,1,1,2,2,0,0,0,ConversionPharmaceuticalCode,-,,,,,,",
-            "8,1,1,2,2,0,0,0,system,@system,,,,,,", "9,1,1,2,2,0,0,0,kind,@kind,,,,,,", "10,1,1,2,2,1,0,0,ConversionREcode,-,,,,,,",
-            "11,1,1,2,2,2,0,0,ConversionYJcode,-,,,,,,", "12,1,2,0,0,0,0,0,Note,-,,,,,,"})
+            "0,1,0,0,0,0,0,0,Rx,-,,,,-,-,-,", "1,1,0,0,0,0,0,0,ver,@ver,,,,,,,", "2,1,1,0,0,0,0,0,Rp,-,,,,-,-,-,",
+            "3,1,1,1,0,0,0,0,Usage,-,,,,,,,", "4,1,1,2,0,0,0,0,Drug,-,,,,-,-,-,", "5,1,1,2,0,0,0,0,code,@code,,,,,,,",
+            "6,1,1,2,1,0,0,0,DrugName,-,,,,,,,", "7,1,1,2,2,0,0,0,ConversionPharmaceuticalCode,-,,,,,,,",
+            "8,1,1,2,2,0,0,0,system,@system,,,,,,,", "9,1,1,2,2,0,0,0,kind,@kind,,,,,,,", "10,1,1,2,2,1,0,0,ConversionREcode,-,,,,,,,",
+            "11,1,1,2,2,2,0,0,ConversionYJcode,-,,,,,,,", "12,1,2,0,0,0,0,0,Note,-,,,,,,,"})
         Dim Sdoc As String = "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<Rx ver=""2"">" &
             "<Rp><Usage>朝食後</Usage><Drug code=""620000001""><DrugName>アムロジピン錠5mg</DrugName>" &
             "<ConversionPharmaceuticalCode system=""YJ"" kind=""1""><ConversionREcode>620000001</ConversionREcode><ConversionYJcode>2171022F1011</ConversionYJcode></ConversionPharmaceuticalCode></Drug></Rp>" &
