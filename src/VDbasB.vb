@@ -10,6 +10,10 @@ Module VDbasB
     Public Ireki_entry_No As Integer = 0
     Public Breki_open As Boolean = False
     Public IsougoShow As Integer = 1
+    ' The rows of the hit window (DX_sougoF.sougoBunPA) that KinkiHitShowVD adds, by hit number.
+    Public hitT_ctr(), syouzyouT_ctr(), sayouT_ctr(), yakuT_ctr() As TextBox
+    ' True when KinkiDrugCheckVD found no hit; a contraindication hit sets it False.
+    Public Bsougo_nasi As Boolean
 
     ''' <summary>
     ''' Iflug 1 appends one CSV line: the time in the current culture's general date/time pattern,

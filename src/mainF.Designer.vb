@@ -24,6 +24,7 @@ Partial Class mainF
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sougoM, sougoRekiM, sougoDrugM As System.Windows.Forms.ToolStripMenuItem
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -40,6 +41,9 @@ Partial Class mainF
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
+        Me.sougoM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoRekiM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoDrugM = New System.Windows.Forms.ToolStripMenuItem
         Me.menuMS.SuspendLayout()
         Me.guideSS.SuspendLayout()
         Me.SuspendLayout()
@@ -51,9 +55,18 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'sougoM, sougoRekiM, sougoDrugM
+        '
+        Me.sougoM.Name = "sougoM"
+        Me.sougoM.Text = "相互作用の確認"
+        Me.sougoRekiM.Name = "sougoRekiM"
+        Me.sougoRekiM.Text = "相互作用の確認（過去1年の調剤を含む）"
+        Me.sougoDrugM.Name = "sougoDrugM"
+        Me.sougoDrugM.Text = "医薬品の相互作用"
         '
         'endM
         '

@@ -44,6 +44,51 @@ Public Class mainF
         MsgBox(sender.Text & "が終了しました。")
     End Sub
 
+    ''' <summary>
+    ''' Checks the current prescription and the patient's concomitant drugs for interactions
+    ''' (sougoRekiM: with the dispensings of the past year too); the hit window shows the hits, the
+    ''' guide says when there is none.
+    ''' </summary>
+    Private Sub sougoM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoM.Click, sougoRekiM.Click
+        Dim Sdrug_reki(-1, -1) As String
+        SougoCsvRead()
+        VDbasB.Bsougo_nasi = False
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        VDbasB.KinkiDrugCheckVD(con, Sdrug_reki, IniB.Ssougo_folder & "Generic_Name.csv", If(sender Is sougoRekiM, 3, 1))
+        mainB.CloseNewDrugCON(con)
+        If VDbasB.Bsougo_nasi Then guideL.Text = "相互作用はありません。"
+    End Sub
+
+    ''' <summary>
+    ''' Lists the interaction partners of the drug in the drug box: it becomes the slot's only
+    ''' drug, with no prescription, and DX_sougoF lists for it.
+    ''' </summary>
+    Private Sub sougoDrugM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoDrugM.Click
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        Dim cmd As New OleDb.OleDbCommand
+        cmd.Connection = con
+        cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE D_name=?"
+        cmd.Parameters.AddWithValue("@name", cons_drugCO0.Text)
+        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim Bfound As Boolean = rd.Read
+        If Bfound Then
+            InsuDataB.Idrug_array_suu(InsuDataB.IpresNo) = 0
+            InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, 0) = ""
+            For f As Integer = 1 To 4 : InsuDataB.Sdrug_pres_Data(InsuDataB.IpresNo, f, 0) = StrCheck(rd(f - 1)) : Next
+        End If
+        rd.Close()
+        mainB.CloseNewDrugCON(con)
+        SougoCsvRead()
+        If Bfound Then DX_sougoF.Show()
+    End Sub
+
+    ' The CSV source (IniB.IsougoKind = 1) reads its code list and texts before each use.
+    Private Sub SougoCsvRead()
+        If IniB.IsougoKind <> 1 Then Exit Sub
+        VDbasB.SougoGenericYJ_Read(IniB.Ssougo_folder & "Generic_Name.csv")
+        VDbasB.SougoHonbunRead(IniB.Ssougo_folder & "leveg-honbun.csv", 0)
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
