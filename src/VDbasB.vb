@@ -608,9 +608,9 @@ ErrorHandle:
         ' SougoGenericYJ_Read.
         For igrp As Integer = 0 To UBound(Ssougo_YJ)
             For k = 0 To UBound(Sdrug, 2)
-                If Ssougo_YJ(igrp) = Sdrug(0, k) Then
+                If Ssougo_YJ(igrp) = Left(Sdrug(0, k), 9) Then
                     ReDim Preserve Skizoku_gene(1, retc)
-                    Skizoku_gene(0, retc) = Sdrug(0, k)
+                    Skizoku_gene(0, retc) = Ssougo_YJ(igrp)
                     Skizoku_gene(1, retc) = Sdrug(1, k)
                     retc += 1
                 End If
@@ -634,7 +634,7 @@ ErrorHandle:
             ' later entry is passed over until the pointer reaches that entry.
             If Sreadline(2) = Skizoku_gene(0, KDrec_suu) Then
                 For k = 0 To UBound(Sdrug, 2)
-                    If Sreadline(6) = Sdrug(0, k) Then
+                    If Sreadline(6) = Left(Sdrug(0, k), 9) Then
                         ReDim Preserve Skinki_gene_drug(7, i)
                         Skinki_gene_drug(0, i) = Sreadline(2)
                         Skinki_gene_drug(1, i) = Skizoku_gene(1, KDrec_suu)
