@@ -21,6 +21,7 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -37,6 +38,7 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.qrM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
@@ -51,9 +53,14 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.qrM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'qrM
+        '
+        Me.qrM.Name = "qrM"
+        Me.qrM.Text = "処方箋QRコード"
         '
         'endM
         '

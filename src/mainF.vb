@@ -44,6 +44,11 @@ Public Class mainF
         MsgBox(sender.Text & "が終了しました。")
     End Sub
 
+    ''' <summary>Shows the current prescription's QR code (pictureF).</summary>
+    Private Sub qrM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles qrM.Click
+        pictureF.Show()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
