@@ -16,6 +16,9 @@ Partial Class mainF
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents cons_custCO0, cons_drugCO0, cons_drugCO2, cons_drugCO3 As System.Windows.Forms.ComboBox
+    Friend WithEvents custL As System.Windows.Forms.Label
+    Friend WithEvents kaoFitLI As System.Windows.Forms.ListBox
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -24,6 +27,12 @@ Partial Class mainF
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
+        Me.cons_custCO0 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO0 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO2 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO3 = New System.Windows.Forms.ComboBox
+        Me.custL = New System.Windows.Forms.Label
+        Me.kaoFitLI = New System.Windows.Forms.ListBox
         Me.menuMS.SuspendLayout()
         Me.guideSS.SuspendLayout()
         Me.SuspendLayout()
@@ -53,9 +62,37 @@ Partial Class mainF
         '
         Me.guideL.Name = "guideL"
         '
+        'cons_custCO0 (patient), custL (the current patient), kaoFitLI (OQS candidates), cons_drugCO0/2/3 (drug, ingredient, general names)
+        '
+        Me.cons_custCO0.Location = New System.Drawing.Point(12, 32)
+        Me.cons_custCO0.Name = "cons_custCO0"
+        Me.cons_custCO0.Size = New System.Drawing.Size(240, 20)
+        Me.custL.Location = New System.Drawing.Point(12, 58)
+        Me.custL.Name = "custL"
+        Me.custL.Size = New System.Drawing.Size(616, 200)
+        Me.kaoFitLI.Location = New System.Drawing.Point(258, 32)
+        Me.kaoFitLI.Name = "kaoFitLI"
+        Me.kaoFitLI.Size = New System.Drawing.Size(370, 100)
+        Me.kaoFitLI.Visible = False
+        Me.cons_drugCO0.Location = New System.Drawing.Point(12, 264)
+        Me.cons_drugCO0.Name = "cons_drugCO0"
+        Me.cons_drugCO0.Size = New System.Drawing.Size(200, 20)
+        Me.cons_drugCO2.Location = New System.Drawing.Point(220, 264)
+        Me.cons_drugCO2.Name = "cons_drugCO2"
+        Me.cons_drugCO2.Size = New System.Drawing.Size(200, 20)
+        Me.cons_drugCO3.Location = New System.Drawing.Point(428, 264)
+        Me.cons_drugCO3.Name = "cons_drugCO3"
+        Me.cons_drugCO3.Size = New System.Drawing.Size(200, 20)
+        '
         'mainF
         '
         Me.ClientSize = New System.Drawing.Size(640, 400)
+        Me.Controls.Add(Me.kaoFitLI)
+        Me.Controls.Add(Me.cons_custCO0)
+        Me.Controls.Add(Me.custL)
+        Me.Controls.Add(Me.cons_drugCO0)
+        Me.Controls.Add(Me.cons_drugCO2)
+        Me.Controls.Add(Me.cons_drugCO3)
         Me.Controls.Add(Me.guideSS)
         Me.Controls.Add(Me.menuMS)
         Me.MainMenuStrip = Me.menuMS

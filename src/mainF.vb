@@ -11,7 +11,59 @@ Public Class mainF
         Next
         IniB.INI_READ()
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
+        DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 1, "", 0)
+        DataHyouziB.SetDrugComboDaHy(cons_drugCO0, False, False, True, IniB.Bitti_combo, 1, False, False, False, "")
+        DataHyouziB.SetDrugSeibunComboDaHy(cons_drugCO2, IniB.Bitti_combo, 1, "")
+        DataHyouziB.SetDrugGeneralComboDaHy(cons_drugCO3, IniB.Bitti_combo, 1, "")
     End Sub
+
+    ''' <summary>
+    ''' Enter searches the patient box as the other patient boxes do: a date by birth date, a number
+    ''' by patient ID, kana by furigana, anything else by name. No hit says so in the box, one hit
+    ''' is chosen at once, several drop the list down to pick from.
+    ''' </summary>
+    Private Sub cons_custCO0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cons_custCO0.KeyPress
+        If e.KeyChar <> ChrW(13) Then Exit Sub
+        e.Handled = True
+        Dim Skey As String = ChrCndA(Trim(cons_custCO0.Text))
+        If IsDate(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 3, Skey, 0)
+        ElseIf IsNumeric(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 2, Skey, 0)
+        ElseIf Len(KanaChoice(Skey)) = Len(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 4, ChrCndK(Skey), 0)
+        Else
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 5, Skey, 0)
+        End If
+        If cons_custCO0.Items.Count = 0 Then
+            cons_custCO0.Text = "該当者なし"
+        ElseIf cons_custCO0.Items.Count = 1 Then
+            cons_custCO0.SelectedIndex = 0
+            cons_custCO0_SelectionChangeCommitted(cons_custCO0, e)
+        Else
+            cons_custCO0.DroppedDown = True
+        End If
+    End Sub
+
+    Private Sub cons_custCO0_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cons_custCO0.SelectionChangeCommitted
+        If cons_custCO0.SelectedIndex < 0 Then Exit Sub
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        CUST_YOMIKOMI(con, CStr(cons_custCO0.Items(cons_custCO0.SelectedIndex)))
+        mainB.CloseNewTyouzaiCON(con)
+    End Sub
+
+    ''' <summary>
+    ''' Reads patient Sname with the insurance valid today into the current slot, loads their latest
+    ''' consultation into it and shows them. False when there is no such patient.
+    ''' </summary>
+    Public Function CUST_YOMIKOMI(ByRef con As OleDb.OleDbConnection, ByVal Sname As String) As Boolean
+        DBin_outB.ClearCustInOut(3)
+        If DBin_outB.DataCustInOut(con, "", Sname, Format(Now, "yyyy/MM/dd"), 2) = False Then Return False
+        InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
+        InsuDataB.ReadPresDataInDa(con, InsuDataB.IpresNo)
+        DataHyouziB.HyouziCustDaHy(con, InsuDataB.IpresNo)
+        Return True
+    End Function
 
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
