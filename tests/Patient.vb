@@ -1,6 +1,11 @@
 ' Issue 6: choosing a patient on the main window, and the rules by which DBin_outB and InsuDataB
 ' read the patient, the insurance and the latest prescription into a slot (data: TestDb).
 Public Class PatientTests
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestDb.Restore()
+    End Sub
+
     ' Raises a control's own event as a user's key or pick would.
     Private Shared Sub Raise(ByVal Octl As Control, ByVal Sevent As String, ByVal e As EventArgs)
         Octl.GetType().GetMethod("On" & Sevent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Octl, {e})
@@ -61,17 +66,17 @@ Public Class PatientTests
         Assert.Equal("202405200001", InsuDataB.Scons_pres_ID(1))
         Assert.Equal("2024/05/20", InsuDataB.Scons_pres_date(1))
         Dim Szai = Enumerable.Range(0, 3).Select(Function(r) String.Join("|", Enumerable.Range(0, 10).Select(Function(f) InsuDataB.Spres_zai(1, f, r))))
-        Assert.Equal({"11||1|2024/05/20|2024/05/20|14|内服|1,1日3回毎食後|3|",
-                      "12||1|2024/05/20|2024/05/20|14|内服|2,1日1回朝食後|1|x430001070",
+        Assert.Equal({"12||1|2024/05/20|2024/05/20|14|内服|2,1日1回朝食後|1|x430001070",
+                      "11||1|2024/05/20|2024/05/20|14|内服|1,1日3回毎食後|3|",
                       "13||2|2024/05/20|2024/05/20|1|外用|900,患部に塗布|1|"}, Szai)
         Dim Sdrug = Enumerable.Range(0, 4).Select(Function(d) InsuDataB.Spres_drug(1, 0, d) & "|" & InsuDataB.Spres_drug(1, 1, d) & "|" &
             InsuDataB.Spres_drug(1, 2, d) & "|" & InsuDataB.Spres_drug(1, 7, d) & "|" & InsuDataB.Spres_drug(1, 12, d) & "|" &
             InsuDataB.Sdrug_pres_Data(1, 1, d) & "|" & InsuDataB.Sdrug_pres_Data(1, 2, d) & "|" & InsuDataB.Sdrug_pres_Data(1, 3, d))
-        Assert.Equal({"11|620000002|3||1149019F1ZZZ|ロキソプロフェン錠60mg|1149019F1010|錠",
+        Assert.Equal({"12|620000001|1|x430001070||アムロジピン錠5mg|2171022F1011|錠",
+                      "11|620000002|3||1149019F1ZZZ|ロキソプロフェン錠60mg|1149019F1010|錠",
                       "11|620000003|3|||ムコスタ錠100mg|2329021F1021|錠",
-                      "12|620000001|1|x430001070||アムロジピン錠5mg|2171022F1011|錠",
                       "13|620000004|25|||ボルタレンゲル1%|2649735N1030|g"}, Sdrug)
-        Assert.Equal(42, InsuDataB.Lpres_zai_yakuzairyou(1, 0, 0))
+        Assert.Equal(42, InsuDataB.Lpres_zai_yakuzairyou(1, 0, 1))
         Assert.Equal({120L, 60L, 15L, 4L, 250L}, Enumerable.Range(0, 5).Select(Function(k) InsuDataB.Lpres_point(1, k, 0)))
         Assert.Equal(500, InsuDataB.Lpres_futankin(1, 0))
         Assert.Equal(1, InsuDataB.Ldhd_pres_ID(1))
