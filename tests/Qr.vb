@@ -7,17 +7,13 @@ Public Class QrTests
         TestDb.Restore()
     End Sub
 
-    ' Makes the test databases and reads patient Stel with their latest prescription into the
-    ' current slot, as choosing them on the main window does.
+    ' Makes the test databases and chooses patient Stel on the main window (the ID and Enter in
+    ' its patient box), which reads them and their latest prescription into the current slot.
     Private Shared Function Pick(ByVal Stel As String) As mainF
         TestDb.Make()
         Dim frm As mainF = TestStart.MainForm()
-        Dim con = mainB.OpenNewTyouzaiCON()
-        DBin_outB.ClearCustInOut(3)
-        DBin_outB.DataCustInOut(con, Stel, "", Format(Now, "yyyy/MM/dd"), 2)
-        InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
-        InsuDataB.ReadPresDataInDa(con, InsuDataB.IpresNo)
-        mainB.CloseNewTyouzaiCON(con)
+        frm.cons_custCO0.Text = Stel
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.cons_custCO0, {New KeyPressEventArgs(ChrW(13))})
         Return frm
     End Function
 
@@ -36,23 +32,23 @@ Public Class QrTests
         Application.DoEvents()
         Dim pic As pictureF = 調剤支援v16.My.MyProject.Forms.pictureF
         Try
-        Assert.True(pic.Visible)
-        Dim Smatrix = New QRCoder.QRCodeGenerator().CreateQrCode(Text.Encoding.GetEncoding("shift_jis").GetBytes(Out(True)), QRCoder.QRCodeGenerator.ECCLevel.M).ModuleMatrix
-        Dim Bmp As New Drawing.Bitmap(1000, 1000)
-        pic.variousP.DrawToBitmap(Bmp, New Drawing.Rectangle(0, 0, 1000, 1000))
-        Dim Dmm As Double = Drawing.Graphics.FromImage(Bmp).DpiX / 25.4     ' pixels a millimetre, as the paint drew them
-        Dim Iwrong As Integer = 0
-        For Iy As Integer = 0 To Smatrix.Count - 1
-            For Ix As Integer = 0 To Smatrix.Count - 1
-                Dim Bdark As Boolean = Bmp.GetPixel(CInt((Ix + 0.5) * Dmm), CInt((Iy + 0.5) * Dmm)).GetBrightness() < 0.5
-                If Bdark <> Smatrix(Iy)(Ix) Then Iwrong += 1
+            Assert.True(pic.Visible)
+            Dim Smatrix = New QRCoder.QRCodeGenerator().CreateQrCode(Text.Encoding.GetEncoding("shift_jis").GetBytes(Out(True)), QRCoder.QRCodeGenerator.ECCLevel.M).ModuleMatrix
+            Dim Bmp As New Drawing.Bitmap(1000, 1000)
+            pic.variousP.DrawToBitmap(Bmp, New Drawing.Rectangle(0, 0, 1000, 1000))
+            Dim Dmm As Double = Drawing.Graphics.FromImage(Bmp).DpiX / 25.4     ' pixels a millimetre, as the paint drew them
+            Dim Iwrong As Integer = 0
+            For Iy As Integer = 0 To Smatrix.Count - 1
+                For Ix As Integer = 0 To Smatrix.Count - 1
+                    Dim Bdark As Boolean = Bmp.GetPixel(CInt((Ix + 0.5) * Dmm), CInt((Iy + 0.5) * Dmm)).GetBrightness() < 0.5
+                    If Bdark <> Smatrix(Iy)(Ix) Then Iwrong += 1
+                Next
             Next
-        Next
-        Assert.Equal(0, Iwrong)
-        Assert.Equal(CInt(Smatrix.Count * Dmm + 12), pic.variousP.Width)
-        Assert.Equal(pic.variousP.Width + 24, pic.Width)
+            Assert.Equal(0, Iwrong)
+            Assert.Equal(CInt(Smatrix.Count * Dmm + 12), pic.variousP.Width)
+            Assert.Equal(pic.variousP.Width + 24, pic.Width)
         Finally
-        pic.Close()
+            pic.Close()
         End Try
     End Sub
 
