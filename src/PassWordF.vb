@@ -87,6 +87,7 @@ Friend Class PassWordF
             Breki_open = True
             Sreki_entry_log = Sreki_entry_n(Ireki_entry_No - 1)
         End If
+        RekiAccessLog(RekiLogFilename(), "ログイン", 1)
         Close()
     End Sub
     Private Sub TatoOk()

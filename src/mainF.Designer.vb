@@ -13,6 +13,7 @@ Partial Class mainF
     Private components As System.ComponentModel.IContainer
     Friend WithEvents menuMS As System.Windows.Forms.MenuStrip
     Friend WithEvents jobM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -21,6 +22,7 @@ Partial Class mainF
     Private Sub InitializeComponent()
         Me.menuMS = New System.Windows.Forms.MenuStrip
         Me.jobM = New System.Windows.Forms.ToolStripMenuItem
+        Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
@@ -35,9 +37,14 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.loginM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'loginM
+        '
+        Me.loginM.Name = "loginM"
+        Me.loginM.Text = "記録者ログイン"
         '
         'endM
         '

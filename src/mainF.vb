@@ -13,6 +13,10 @@ Public Class mainF
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
     End Sub
 
+    Private Sub loginM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles loginM.Click
+        PassWordF.ShowDialog()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
