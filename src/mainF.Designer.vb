@@ -22,6 +22,7 @@ Partial Class mainF
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -43,6 +44,7 @@ Partial Class mainF
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.qrM = New System.Windows.Forms.ToolStripMenuItem
+        Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
@@ -66,7 +68,7 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
         '
@@ -83,6 +85,11 @@ Partial Class mainF
         '
         Me.qrM.Name = "qrM"
         Me.qrM.Text = "処方箋QRコード"
+        '
+        'loginM
+        '
+        Me.loginM.Name = "loginM"
+        Me.loginM.Text = "記録者ログイン"
         '
         'endM
         '

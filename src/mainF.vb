@@ -146,6 +146,10 @@ Public Class mainF
         pictureF.Show()
     End Sub
 
+    Private Sub loginM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles loginM.Click
+        PassWordF.ShowDialog()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
