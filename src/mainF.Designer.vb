@@ -21,10 +21,16 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents epsM, QRcodeM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sougoM, sougoRekiM, sougoDrugM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cons_custCO0, cons_drugCO0, cons_drugCO2, cons_drugCO3 As System.Windows.Forms.ComboBox
+    Friend WithEvents custL As System.Windows.Forms.Label
+    Friend WithEvents kaoFitLI As System.Windows.Forms.ListBox
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -38,11 +44,22 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.qrM = New System.Windows.Forms.ToolStripMenuItem
+        Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.epsM = New System.Windows.Forms.ToolStripMenuItem
         Me.QRcodeM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
+        Me.sougoM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoRekiM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoDrugM = New System.Windows.Forms.ToolStripMenuItem
+        Me.cons_custCO0 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO0 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO2 = New System.Windows.Forms.ComboBox
+        Me.cons_drugCO3 = New System.Windows.Forms.ComboBox
+        Me.custL = New System.Windows.Forms.Label
+        Me.kaoFitLI = New System.Windows.Forms.ListBox
         Me.menuMS.SuspendLayout()
         Me.guideSS.SuspendLayout()
         Me.SuspendLayout()
@@ -54,9 +71,28 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.epsM, Me.QRcodeM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.epsM, Me.QRcodeM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'sougoM, sougoRekiM, sougoDrugM
+        '
+        Me.sougoM.Name = "sougoM"
+        Me.sougoM.Text = "相互作用の確認"
+        Me.sougoRekiM.Name = "sougoRekiM"
+        Me.sougoRekiM.Text = "相互作用の確認（過去1年の調剤を含む）"
+        Me.sougoDrugM.Name = "sougoDrugM"
+        Me.sougoDrugM.Text = "医薬品の相互作用"
+        '
+        'qrM
+        '
+        Me.qrM.Name = "qrM"
+        Me.qrM.Text = "処方箋QRコード"
+        '
+        'loginM
+        '
+        Me.loginM.Name = "loginM"
+        Me.loginM.Text = "記録者ログイン"
         '
         'epsM, QRcodeM
         '
@@ -99,9 +135,37 @@ Partial Class mainF
         '
         Me.guideL.Name = "guideL"
         '
+        'cons_custCO0 (patient), custL (the current patient), kaoFitLI (OQS candidates), cons_drugCO0/2/3 (drug, ingredient, general names)
+        '
+        Me.cons_custCO0.Location = New System.Drawing.Point(12, 32)
+        Me.cons_custCO0.Name = "cons_custCO0"
+        Me.cons_custCO0.Size = New System.Drawing.Size(240, 20)
+        Me.custL.Location = New System.Drawing.Point(12, 58)
+        Me.custL.Name = "custL"
+        Me.custL.Size = New System.Drawing.Size(616, 200)
+        Me.kaoFitLI.Location = New System.Drawing.Point(258, 32)
+        Me.kaoFitLI.Name = "kaoFitLI"
+        Me.kaoFitLI.Size = New System.Drawing.Size(370, 100)
+        Me.kaoFitLI.Visible = False
+        Me.cons_drugCO0.Location = New System.Drawing.Point(12, 264)
+        Me.cons_drugCO0.Name = "cons_drugCO0"
+        Me.cons_drugCO0.Size = New System.Drawing.Size(200, 20)
+        Me.cons_drugCO2.Location = New System.Drawing.Point(220, 264)
+        Me.cons_drugCO2.Name = "cons_drugCO2"
+        Me.cons_drugCO2.Size = New System.Drawing.Size(200, 20)
+        Me.cons_drugCO3.Location = New System.Drawing.Point(428, 264)
+        Me.cons_drugCO3.Name = "cons_drugCO3"
+        Me.cons_drugCO3.Size = New System.Drawing.Size(200, 20)
+        '
         'mainF
         '
         Me.ClientSize = New System.Drawing.Size(640, 400)
+        Me.Controls.Add(Me.kaoFitLI)
+        Me.Controls.Add(Me.cons_custCO0)
+        Me.Controls.Add(Me.custL)
+        Me.Controls.Add(Me.cons_drugCO0)
+        Me.Controls.Add(Me.cons_drugCO2)
+        Me.Controls.Add(Me.cons_drugCO3)
         Me.Controls.Add(Me.guideSS)
         Me.Controls.Add(Me.menuMS)
         Me.MainMenuStrip = Me.menuMS
