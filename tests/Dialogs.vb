@@ -1,4 +1,5 @@
-' Answers the modal dialogs (MsgBox, InputBox) that a job shows, in order, and keeps their texts.
+' Answers the modal dialogs (MsgBox, InputBox) that a job shows, in order, and keeps their texts;
+' it stops when the queued answers run out.
 Public Module Dialogs
     Public Shown As New List(Of String)
     Private answers As New Queue(Of String)
@@ -15,9 +16,10 @@ Public Module Dialogs
     End Sub
 
     Private Sub tick_Tick(sender As Object, e As EventArgs) Handles tick.Tick
+        If answers.Count = 0 Then tick.Stop() : Exit Sub
         For Each frm As Form In Application.OpenForms
-            If Not frm.Modal OrElse TypeOf frm Is mainF Then Continue For
-            Dim Sanswer As String = If(answers.Count > 0, answers.Dequeue(), "OK")
+            If Not frm.Modal OrElse frm.GetType().Assembly Is GetType(mainF).Assembly Then Continue For
+            Dim Sanswer As String = answers.Dequeue()
             Shown.Add(DialogText(frm))
             Dim box As TextBox = AllControls(frm).OfType(Of TextBox)().FirstOrDefault()
             Dim Sresult As String = Sanswer
