@@ -23,10 +23,11 @@ Public Class EpsTests
         TestDb.Restore()
     End Sub
 
-    ' Opens epsF from mainF's menu and picks the patient in its patient box (Enter on the name).
-    Private Function OpenEps() As epsF
+    ' Opens epsF from mainF's menu and picks the patient in its patient box (Enter on the name);
+    ' Iok message boxes to come are answered OK.
+    Private Function OpenEps(Optional ByVal Iok As Integer = 0) As epsF
         Dim frm As mainF = TestStart.MainForm()
-        Dialogs.Answer()
+        Dialogs.Answer(Enumerable.Repeat("OK", Iok).ToArray())
         frm.epsM.PerformClick()
         Application.DoEvents()
         Dim F As epsF = epsF.FormInstance
@@ -81,7 +82,7 @@ Public Class EpsTests
     Public Sub EachRequestKindIsWrittenWithItsFields()
         Dim frm As mainF = TestStart.MainForm()
         Enter(frm.cons_custCO0, "山田花子")
-        Dim F As epsF = OpenEps()
+        Dim F As epsF = OpenEps(15)
         Dim Sinsu As String = "<InsurerNumber>06139999</InsurerNumber><InsuredCardSymbol>AB</InsuredCardSymbol><InsuredIdentificationNumber>777</InsuredIdentificationNumber><InsuredBranchNumber>02</InsuredBranchNumber>"
         Dim Sbody As New Dictionary(Of String, String) From {
             {"PIR07", Sinsu & "<EpcEraseFlag>aaaa</EpcEraseFlag><PrescriptionInfoCount>0</PrescriptionInfoCount>"},
@@ -143,7 +144,7 @@ Public Class EpsTests
     ' document reaches the QR input screen and its signature is checked.
     <Fact>
     Public Sub EmbeddedDocumentsAreDecodedAndThePrescriptionReachesTheQrScreen()
-        Dim F As epsF = OpenEps()
+        Dim F As epsF = OpenEps(1)
         Reply("PIR07", "<PrescriptionId>P0001</PrescriptionId><PrescriptionInformation>" & B64(Doc("ElectronicPrescription", "Medication", "PrescriptionDocument").Replace("</Electronic", "<PrescriptionSign>c2ln</PrescriptionSign></Electronic")) & "</PrescriptionInformation>")
         Click(F, "PIR07resB")
         Assert.Equal("P0001", Cell(F.epsDGV, "処方箋ID", 0))
@@ -211,7 +212,7 @@ Public Class EpsTests
     ' Request files are numbered per kind and day: the day's next number, 0001 on a new day.
     <Fact>
     Public Sub TheRequestNumberCountsPerKindAndDay()
-        Dim F As epsF = OpenEps()
+        Dim F As epsF = OpenEps(3)
         Dim Scount As String = mainB.SinfoDir & "\TaData\State\EPSsiPIR09reqNo.dat"
         File.WriteAllText(Scount, "0007_20000101")
         Click(F, "PIR09reqB")
@@ -226,7 +227,7 @@ Public Class EpsTests
     ' Without the layout master a request is not written and a reply is not read; each says so.
     <Fact>
     Public Sub AMissingMasterSaysSo()
-        Dim F As epsF = OpenEps()
+        Dim F As epsF = OpenEps(3)
         mainB.SinfoDir = Sout
         Reply("PIR09", "<PrescriptionId>P0009</PrescriptionId>")
         Click(F, "PIR09reqB")
