@@ -320,11 +320,11 @@ Public Class labelF
                     ' Boxes 0, 1, 7 and 8 sit in tackGB, and boxes 2 to 6 sit inside Picture2. The
                     ' lookups are by name within each container, so moving a box to another
                     ' container breaks them.
-                    If Val(tackGB.Controls("tack_setT" & i.ToString()).Text) > 0 Then
+                    If Val(tackGB.Controls("tack_setT" & i.ToString()).Text) <= 0 Then
                         Exit Sub
                     End If
                 Case 4, 5, 6
-                    If Val(Picture2.Controls("tack_setT" & i.ToString()).Text) > 0 Then
+                    If Val(Picture2.Controls("tack_setT" & i.ToString()).Text) <= 0 Then
                         Exit Sub
                     End If
                 Case 2, 3
@@ -575,7 +575,7 @@ Public Class labelF
             If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\Label\label\Form.dat") = True Then
                 My.Computer.FileSystem.DeleteFile(mainB.SinfoDir & "\Label\label\Form.dat")
             End If
-            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, System.Text.Encoding.Default)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)

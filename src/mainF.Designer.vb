@@ -14,6 +14,8 @@ Partial Class mainF
     Friend WithEvents menuMS As System.Windows.Forms.MenuStrip
     Friend WithEvents jobM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents labelM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "labelM", .Text = "ラベル印刷"}
+    Friend WithEvents yakutaiM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "yakutaiM", .Text = "薬袋参照"}
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
 
@@ -35,7 +37,7 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.labelM, Me.yakutaiM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
         '

@@ -13,6 +13,14 @@ Public Class mainF
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
     End Sub
 
+    Private Sub labelM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelM.Click
+        labelF.Show()
+    End Sub
+
+    Private Sub yakutaiM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles yakutaiM.Click
+        DX_yakutaiF.Show()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
