@@ -4,9 +4,9 @@
 ''' </summary>
 Module PrintB
 
-    ''' <summary>Chooses the printer by name; an empty name (none set in the settings) keeps the default printer.</summary>
+    ''' <summary>Chooses the installed printer of that name; a name not installed (or none set) keeps the printer as it is.</summary>
     Public Sub SetPrinterPrint(ByVal Sname As String)
-        If Len(Sname) > 0 Then mainB.PrinDocu.PrinterSettings.PrinterName = Sname
+        If Printing.PrinterSettings.InstalledPrinters.Cast(Of String).Contains(Sname) Then mainB.PrinDocu.PrinterSettings.PrinterName = Sname
     End Sub
 
     ''' <summary>Takes the printer's paper source number Isource (0 is the first); a printer that lists fewer keeps its own.</summary>
@@ -79,9 +79,9 @@ Module PrintB
                 Case "*"
                     Smozi = Sno
                 Case "$"
-                    Smozi = "" 'TODO
+                    Smozi = InsuDataB.Scons_pres_date(InsuDataB.IpresNo)
                 Case "#"
-                    Smozi = "" 'TODO
+                    Smozi = InsuDataB.Scust_pres_name(InsuDataB.IpresNo)
                 Case "!"
                     Smozi = PrivateB7.C_tenmei
                 Case "%"

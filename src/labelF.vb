@@ -575,7 +575,7 @@ Public Class labelF
             If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\Label\label\Form.dat") = True Then
                 My.Computer.FileSystem.DeleteFile(mainB.SinfoDir & "\Label\label\Form.dat")
             End If
-            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, System.Text.Encoding.Default)
+            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, New System.Text.UTF8Encoding(False))
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)

@@ -1,0 +1,325 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Reflection
+
+' Label printing (issue 12): labelF and DX_yakutaiF opened from mainF's menu. Prints go through a
+' PreviewPrintController on mainB.PrinDocu; under Mono even a preview needs an installed printer
+' (cups with printer-driver-cups-pdf). The preview pages are 96 pixels to the inch.
+Public Class LabelsTests
+    Private Shared ReadOnly Blue As Color = Color.FromArgb(255, 0, 0, 255)
+
+    Private Shared Function OpenLabel() As labelF
+        TestStart.MainForm().labelM.PerformClick()
+        Application.DoEvents()
+        Return 調剤支援v16.My.MyProject.Forms.labelF
+    End Function
+
+    Private Shared Function Cells(ByVal f As labelF) As Label(,)
+        Return GetType(labelF).GetField("OBlabelL", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+    ' A click on a cell or list; Bshift holds Shift down in Mono's X11 keyboard state.
+    Private Shared Sub Click(ByVal c As Control, Optional ByVal Bshift As Boolean = False)
+        Dim kb As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim keys As Byte() = kb.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(kb)
+        keys(16) = If(Bshift, &H80, 0)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        keys(16) = 0
+    End Sub
+
+    ' Types a sheet layout into the nine boxes.
+    Private Shared Sub Layout(ByVal f As labelF, ByVal ParamArray Svalue() As String)
+        For i As Integer = 0 To 8
+            f.Controls.Find("tack_setT" & i, True)(0).Text = Svalue(i)
+        Next
+    End Sub
+
+    ' Marks cells (column, row) of the grid after clearing it.
+    Private Shared Sub Mark(ByVal f As labelF, ByVal ParamArray Icell() As Integer)
+        f.clearB.PerformClick()
+        For i As Integer = 0 To UBound(Icell) Step 2
+            Click(Cells(f)(Icell(i), Icell(i + 1)))
+        Next
+    End Sub
+
+    Private Shared Function Pages(ByVal b As ToolStripButton) As Bitmap()
+        Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer (cups, printer-driver-cups-pdf)")
+        Dim pc As New PreviewPrintController
+        mainB.PrinDocu.PrintController = pc
+        ' Closes the message boxes of a failed print.
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.GetType().DeclaringType Is GetType(MessageBox)).ToList().ForEach(Sub(m) m.Close())
+        b.PerformClick()
+        t.Dispose()
+        Return pc.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).ToArray()
+    End Function
+
+    ' The pixel columns that hold ink in a rectangle given in millimetres.
+    Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single) As Integer
+        Dim n As Integer = 0
+        For px As Integer = x * 96 / 25.4 To (x + w) * 96 / 25.4
+            For py As Integer = y * 96 / 25.4 To (y + h) * 96 / 25.4
+                If bmp.GetPixel(px, py).GetBrightness() < 0.9 Then n += 1 : Exit For
+            Next
+        Next
+        Return n
+    End Function
+
+    ' Ink in cell (i, j) of the 65面 sheet, portrait.
+    Private Shared Function Cell65(ByVal bmp As Bitmap, ByVal i As Integer, ByVal j As Integer) As Integer
+        Return Ink(bmp, 4.9 + 40.6 * i, 13.2 + 21.25 * j, 38.1, 21.25)
+    End Function
+
+    Private Shared Function Sheet65(ByVal Sstamp As String) As labelF
+        Dim f As labelF = OpenLabel()
+        Layout(f, "5", "13", "4.9", "13.2", "38.1", "21.25", "36", "2.5", "0")
+        f.labelRT.Text = Sstamp
+        f.labelRT.SelectAll()
+        f.labelRT.SelectionFont = New Font("ＭＳ ゴシック", 20)
+        f.ts_print_turnCO.Text = "縦向き印刷"
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub RichTextTemplateIsSavedOpenedDeletedAndToolbarComesBack()
+        TestStart.MainForm()
+        File.Delete(mainB.SinfoDir & "/TaData/State/LabelStete.dat")
+        Dim f As labelF = OpenLabel()
+        Dim Sfile As String = mainB.SinfoDir & "/Label/rtf/試験用.rtf"
+        ' ASCII only: Mono's RTF writer spoils characters past U+00FF.
+        f.labelRT.Text = "Rx *"
+        f.labelRT.SelectAll()
+        f.ts_font_sizeCO.SelectedItem = 14
+        f.ts_font_boldB.PerformClick()
+        ' What the colour dialog sets; Mono raises no BackColorChanged for a hosted text box, so the
+        ' colour is put on the text here.
+        f.ts_fore_colorT.BackColor = Color.Red
+        f.labelRT.SelectionColor = Color.Red
+        Assert.Equal(14, f.labelRT.SelectionFont.Size)
+        Assert.True(f.labelRT.SelectionFont.Bold)
+        Assert.Equal(Color.Red.ToArgb, f.labelRT.SelectionColor.ToArgb)
+        f.rtf_nameT.Text = "試験用"
+        f.rtf_saveB.PerformClick()
+        Assert.True(File.Exists(Sfile))
+        ' Under Mono the list shows "/試験用" (Directory.GetFiles joins the "\"-ended folder with "/").
+        Dim Sitem As String = f.rtfLI.Items.Cast(Of String).Single(Function(s) s.EndsWith("試験用"))
+        f.rtf_clearB.PerformClick()
+        Assert.Equal("", f.labelRT.Text & f.rtf_nameT.Text)
+        f.rtfLI.SelectedItem = Sitem
+        Click(f.rtfLI)
+        Assert.Equal("Rx *", f.labelRT.Text.TrimEnd())
+        f.labelRT.Select(0, 1)
+        Assert.True(f.labelRT.SelectionFont.Bold)
+        Assert.Equal(Color.Red.ToArgb, f.labelRT.SelectionColor.ToArgb)
+        f.rtf_delB.PerformClick()
+        Assert.False(File.Exists(Sfile))
+        Assert.DoesNotContain(Sitem, f.rtfLI.Items.Cast(Of String))
+        f.ts_print_turnCO.Text = "横向き印刷"
+        f.Close()
+        f = OpenLabel()
+        Assert.Equal("14", f.ts_font_sizeCO.Text)
+        Assert.Equal(Color.Red.ToArgb, f.ts_fore_colorT.BackColor.ToArgb)
+        Assert.Equal("横向き印刷", f.ts_print_turnCO.Text)
+        f.ts_print_turnCO.Text = "縦向き印刷"
+        f.Close()
+    End Sub
+
+    ' Typing a layout redraws the grid once every box is valid (the mended test), and Form.dat is
+    ' read back in the encoding it was written in (the name stays "試験12面").
+    <Fact>
+    Public Sub TypedSheetLayoutRedrawsIsSavedChosenAndDeleted()
+        Dim f As labelF = OpenLabel()
+        f.label_clearB.PerformClick()
+        f.label_nameT.Text = "試験12面"
+        Layout(f, "3", "4", "10", "20", "60", "40", "56", "5", "2")
+        Assert.Equal(2, Cells(f).GetUpperBound(0))
+        Assert.Equal(3, Cells(f).GetUpperBound(1))
+        Layout(f, "3", "0", "10", "20", "60", "40", "56", "5", "2")
+        Assert.Equal(3, Cells(f).GetUpperBound(1))
+        Layout(f, "3", "4", "10", "20", "60", "40", "56", "5", "2")
+        f.label_saveB.PerformClick()
+        Assert.Contains("試験12面,3,4,10,20,60,40,56,5,2,", File.ReadAllText(mainB.SinfoDir & "/Label/label/Form.dat"))
+        Assert.Contains("試験12面", f.labelLI.Items.Cast(Of String))
+        f.label_clearB.PerformClick()
+        f.labelLI.SelectedItem = "試験12面"
+        Click(f.labelLI)
+        Assert.Equal("60", f.tack_setT4.Text)
+        Assert.Equal(2, Cells(f).GetUpperBound(0))
+        f.label_delB.PerformClick()
+        Assert.DoesNotContain("試験12面", f.labelLI.Items.Cast(Of String))
+        f.Close()
+    End Sub
+
+    ' A click toggles one cell; a shift-click marks the rectangle from the last click, either way.
+    <Fact>
+    Public Sub CellsAreMarkedByClickAndShiftClick()
+        Dim f As labelF = Sheet65("*")
+        Dim c As Label(,) = Cells(f)
+        Mark(f, 2, 1, 2, 1)
+        Assert.NotEqual(Blue, c(2, 1).BackColor)
+        Click(c(2, 1))
+        Click(c(3, 3), True)
+        Click(c(1, 5))
+        Click(c(0, 4), True)
+        For i As Integer = 0 To 4
+            For j As Integer = 0 To 12
+                Assert.Equal((i >= 2 And i <= 3 And j >= 1 And j <= 3) Or (i <= 1 And j >= 4 And j <= 5), c(i, j).BackColor = Blue)
+            Next
+        Next
+        Assert.Equal("14", c(1, 0).Text)
+        f.Close()
+    End Sub
+
+    ' The marked cells are numbered down the columns from the start number: 8 and 9 in the first
+    ' column, 10 (wider) at the top of the second. Landscape turns the sheet: column 0 lies at the
+    ' bottom of a page wider than it is tall.
+    <Fact>
+    Public Sub PrintNumbersMarkedCellsDownTheColumnsPortraitAndLandscape()
+        Dim f As labelF = Sheet65("*")
+        Mark(f, 0, 0, 0, 1, 1, 0)
+        f.numberT.Text = "8"
+        Dim p() As Bitmap = Pages(f.ts_printB)
+        Assert.Single(p)
+        Assert.True(Cell65(p(0), 1, 0) > Cell65(p(0), 0, 1) * 1.5)
+        Assert.True(Cell65(p(0), 0, 0) > 0)
+        Assert.Equal(0, Cell65(p(0), 1, 1))
+        f.ts_print_turnCO.Text = "横向き印刷"
+        p = Pages(f.ts_printB)
+        Assert.True(p(0).Width > p(0).Height)
+        Assert.True(Ink(p(0), 13.2, 167, 21.25, 38.1) > 0)
+        Assert.Equal(0, Ink(p(0), 13.2, 13.2, 100, 100))
+        f.ts_print_turnCO.Text = "縦向き印刷"
+        f.Close()
+    End Sub
+
+    ' Unlicensed, the printer named in the settings is not taken (with none chosen, nothing
+    ' prints and the failure is reported); with grade 2 it is taken and the label prints.
+    <Fact>
+    Public Sub PrinterChoiceFollowsTheLicenceGate()
+        Dim Sprinter As String = PrinterSettings.InstalledPrinters(0)
+        Dim f As labelF = Sheet65("*")
+        Mark(f, 0, 0)
+        Try
+            IniB.Spr_name(5) = Sprinter
+            mainB.PrinDocu.PrinterSettings.PrinterName = ""
+            Assert.Empty(Pages(f.ts_printB))
+            Assert.Equal("", mainB.PrinDocu.PrinterSettings.PrinterName)
+            mainB.Igrade = 2
+            Assert.Single(Pages(f.ts_printB))
+            Assert.Equal(Sprinter, mainB.PrinDocu.PrinterSettings.PrinterName)
+        Finally
+            mainB.Igrade = 0
+            IniB.Spr_name(5) = ""
+            mainB.PrinDocu.PrinterSettings.PrinterName = Sprinter
+            f.Close()
+        End Try
+    End Sub
+
+    ' The current prescription: RP 0 内服 7 days, RP 1 外用; the template named after RP 0's 用法.
+    Private Shared Function DrugBag(ByVal Sdays As String) As DX_yakutaiF
+        InsuDataB.IpresNo = 0
+        InsuDataB.Scust_pres_name(0) = "試験 花子"
+        InsuDataB.Scons_pres_date(0) = "2024/05/01"
+        InsuDataB.Izai_array_suu(0) = 1
+        InsuDataB.Idrug_array_suu(0) = 1
+        ReDim InsuDataB.Spres_zai(2, 9, 1), InsuDataB.Spres_drug(2, 12, 1), InsuDataB.Sdrug_pres_Data(2, 4, 1)
+        For i As Integer = 0 To 1
+            InsuDataB.Spres_zai(0, 0, i) = "R" & i
+            InsuDataB.Spres_drug(0, 0, i) = "R" & i
+        Next
+        InsuDataB.Spres_zai(0, 6, 0) = "内服"
+        InsuDataB.Spres_zai(0, 7, 0) = "1,試験毎食後"
+        InsuDataB.Spres_zai(0, 5, 0) = Sdays
+        InsuDataB.Spres_zai(0, 6, 1) = "外用"
+        InsuDataB.Spres_zai(0, 7, 1) = "2,1日2回"
+        InsuDataB.Spres_drug(0, 2, 1) = "25"
+        InsuDataB.Sdrug_pres_Data(0, 3, 1) = "g"
+        File.WriteAllText(mainB.SinfoDir & "/Label/rtf/試験毎食後.rtf", "{\rtf1 {\fonttbl{\f0 IPAGothic;}}\f0\fs40 *\par}")
+        調剤支援v16.My.MyProject.Forms.DX_yakutaiF.Close()
+        TestStart.MainForm().yakutaiM.PerformClick()
+        Application.DoEvents()
+        Return 調剤支援v16.My.MyProject.Forms.DX_yakutaiF
+    End Function
+
+    ' Dosage mode draws one label per checked row from the first marked cell, row by row, with
+    ' "見本です" (more ink) while unlicensed; divided-dose mode prints the row's template on as many
+    ' cells as its days.
+    <Fact>
+    Public Sub DrugBagLabelsPrintFromTheCheckedRows()
+        Dim y As DX_yakutaiF = DrugBag("3")
+        Assert.Equal("試験 花子", y.kihonT0.Text)
+        Assert.Equal("試験毎食後", y.y_youhouT(0).Text)
+        Assert.Equal("3", y.y_suuT(0).Text)
+        Assert.Equal("25g", y.y_okiT(1).Text)
+        Assert.Equal(2, UBound(y.l_youyouCH))
+        Dim f As labelF = Sheet65("")
+        Mark(f, 1, 0)
+        y.l_youyouCH(0).Checked = True
+        y.l_youyouCH(1).Checked = True
+        Dim p() As Bitmap = Pages(f.ts_print_taiB)
+        Assert.Single(p)
+        Assert.True(Cell65(p(0), 1, 0) > 0 And Cell65(p(0), 2, 0) > 0)
+        Assert.Equal(0, Cell65(p(0), 3, 0) + Cell65(p(0), 1, 1))
+        mainB.NoPrivate = False
+        Dim Plicensed() As Bitmap = Pages(f.ts_print_taiB)
+        mainB.NoPrivate = True
+        Assert.True(Ink(p(0), 0, 0, 210, 100) > Ink(Plicensed(0), 0, 0, 210, 100))
+        y.l_youyouCH(0).Checked = False
+        y.l_youyouCH(1).Checked = False
+        y.l_bunhouCH(0).Checked = True
+        Mark(f, 3, 0)
+        p = Pages(f.ts_print_taiB)
+        Assert.Single(p)
+        Assert.True(Cell65(p(0), 3, 0) > 0 And Cell65(p(0), 4, 0) > 0 And Cell65(p(0), 0, 1) > 0)
+        Assert.Equal(0, Cell65(p(0), 1, 1) + Cell65(p(0), 2, 0))
+        f.Close()
+        y.Close()
+    End Sub
+
+    ' A page ends at the sheet's last cell: dosage labels go on at the first cell of the next page,
+    ' and a divided-dose row longer than the sheet carries its remaining cells over.
+    <Fact>
+    Public Sub DrugBagLabelsBreakPagesAtTheLastCell()
+        Dim y As DX_yakutaiF = DrugBag("68")
+        Dim f As labelF = Sheet65("")
+        Mark(f, 4, 12)
+        y.l_youyouCH(0).Checked = True
+        y.l_youyouCH(1).Checked = True
+        Dim p() As Bitmap = Pages(f.ts_print_taiB)
+        Assert.Equal(2, p.Length)
+        Assert.True(Cell65(p(0), 4, 12) > 0 And Cell65(p(1), 0, 0) > 0)
+        Assert.Equal(0, Cell65(p(0), 0, 0) + Cell65(p(1), 1, 0))
+        y.l_youyouCH(0).Checked = False
+        y.l_youyouCH(1).Checked = False
+        y.l_bunhouCH(0).Checked = True
+        Mark(f, 0, 0)
+        p = Pages(f.ts_print_taiB)
+        Assert.Equal(2, p.Length)
+        Assert.True(Cell65(p(0), 4, 12) > 0 And Cell65(p(1), 2, 0) > 0)
+        Assert.Equal(0, Cell65(p(1), 3, 0) + Cell65(p(1), 0, 1))
+        f.Close()
+        y.Close()
+    End Sub
+
+    ' PrintFontLen shrinks the font until the text fits the width; PrintFontDel cuts characters
+    ' from the right instead, and leaves a text that fits as it is.
+    <Fact>
+    Public Sub FontLenShrinksAndFontDelCutsToTheWidth()
+        Dim d As New PrintDocument With {.PrintController = New PreviewPrintController}
+        Dim Hfont As Font = Nothing
+        Dim SIw As Single
+        Dim Scut As String = ""
+        Dim Sfit As String = ""
+        AddHandler d.PrintPage, Sub(s, e)
+                                    Hfont = New PrintFontLen("あいうえおかきくけこ", "ＭＳ ゴシック", 20, 100).ChSiseFont(e)
+                                    SIw = e.Graphics.MeasureString("あいうえおかきくけこ", Hfont).Width
+                                    Scut = New PrintFontDel("あいうえおかきくけこ", "ＭＳ ゴシック", 20, 100).ChDelString(e)
+                                    Sfit = New PrintFontDel("あい", "ＭＳ ゴシック", 20, 100).ChDelString(e)
+                                End Sub
+        d.Print()
+        Assert.True(Hfont.Size < 20 And SIw <= 100)
+        Assert.True(Scut.Length > 0 And Scut.Length < 10)
+        Assert.StartsWith(Scut, "あいうえおかきくけこ")
+        Assert.Equal("あい", Sfit)
+    End Sub
+End Class
