@@ -238,7 +238,7 @@ FileOpen_Err:
                     "I_engl_tyuui,I_engl_sougo,D_engl_color,D_engl_tani," & _
                     "D_text1,D_text2,D_text3,D_text4,D_text5," & _
                     "D_double1,D_double2,D_double3,D_double4,D_double5" & _
-                    ") VALUES (?,0,?,'',?," & Val(Sbuffer(5)) & ",'','',0,'','','','','',?,'',?,'','','','','','','','','',0,100,0,0,'','','','','','','','','','','','',0,0,0,0,0)"
+                    ") VALUES (?,0,?,'',?," & Val(Sbuffer(5)) & ",'','',0,'','','','','',?,'',?,'','','','','','','','','','','',0,100,0,0,'','','','','','','','','','','','',0,0,0,0,0)"
                 dr_icCO1.Parameters.Clear()
                 dr_icCO1.Parameters.AddWithValue("@D_ID", Sbuffer(0))
                 dr_icCO1.Parameters.AddWithValue("@D_name", Sbuffer(6))

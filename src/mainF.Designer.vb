@@ -14,6 +14,8 @@ Partial Class mainF
     Friend WithEvents menuMS As System.Windows.Forms.MenuStrip
     Friend WithEvents jobM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
 
@@ -22,6 +24,8 @@ Partial Class mainF
         Me.menuMS = New System.Windows.Forms.MenuStrip
         Me.jobM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugImportM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugUpdateM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
         Me.menuMS.SuspendLayout()
@@ -35,9 +39,19 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.drugImportM, Me.drugUpdateM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'drugImportM
+        '
+        Me.drugImportM.Name = "drugImportM"
+        Me.drugImportM.Text = "新薬価品インポート"
+        '
+        'drugUpdateM
+        '
+        Me.drugUpdateM.Name = "drugUpdateM"
+        Me.drugUpdateM.Text = "医薬品データベース更新"
         '
         'endM
         '

@@ -13,6 +13,14 @@ Public Class mainF
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
     End Sub
 
+    Private Sub drugImportM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugImportM.Click
+        DrugImportF.Show()
+    End Sub
+
+    Private Sub drugUpdateM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugUpdateM.Click
+        DrugUpdateF.Show()
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub
