@@ -3,10 +3,10 @@
 ' VB runtime's own Network.DownloadFile without the dialog. Only the member the program calls.
 Namespace My
     Partial Friend Class MyComputer
-        Public Shadows ReadOnly Property Network As New MonoNetwork
+        Public Shadows ReadOnly Property Network As New MyNetwork
     End Class
 
-    Friend Class MonoNetwork
+    Friend Class MyNetwork
         Public Sub DownloadFile(ByVal address As String, ByVal destinationFileName As String, ByVal userName As String, ByVal password As String, ByVal showUI As Boolean, ByVal connectionTimeout As Integer, ByVal overwrite As Boolean, ByVal onUserCancel As FileIO.UICancelOption)
             Call New Microsoft.VisualBasic.Devices.Network().DownloadFile(address, destinationFileName, userName, password, False, connectionTimeout, overwrite, onUserCancel)
         End Sub

@@ -1,10 +1,10 @@
-' Answers the modal dialogs (MsgBox, InputBox) that a job shows, in order, and keeps their texts.
+' Answers the modal dialogs (MsgBox, InputBox, file dialogs) that a job shows, in order, and keeps their texts.
 Public Module Dialogs
     Public Shown As New List(Of String)
     Private answers As New Queue(Of String)
     Private WithEvents tick As New Timer With {.Interval = 50}
 
-    ''' <summary>Queues answers: a button's result name (Yes, No, OK, Cancel) or, for an InputBox, the text to enter.</summary>
+    ''' <summary>Queues answers: a button's result name (Yes, No, OK, Cancel) or, for an InputBox or a file dialog, the text (file name) to enter.</summary>
     Public Sub Answer(ParamArray Sanswers() As String)
         Shown.Clear()
         answers.Clear()
@@ -19,10 +19,11 @@ Public Module Dialogs
             If Not frm.Modal OrElse TypeOf frm Is mainF Then Continue For
             Dim Sanswer As String = If(answers.Count > 0, answers.Dequeue(), "OK")
             Shown.Add(DialogText(frm))
-            Dim box As TextBox = AllControls(frm).OfType(Of TextBox)().FirstOrDefault()
+            Dim box As Control = AllControls(frm).FirstOrDefault(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
             Dim Sresult As String = Sanswer
             If box IsNot Nothing Then box.Text = Sanswer : Sresult = "OK"
-            Dim btn As Button = AllControls(frm).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult.ToString() = Sresult)
+            Dim btn As IButtonControl = AllControls(frm).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult.ToString() = Sresult)
+            If btn Is Nothing AndAlso box IsNot Nothing Then btn = frm.AcceptButton
             If btn IsNot Nothing Then btn.PerformClick() Else frm.DialogResult = [Enum].Parse(GetType(DialogResult), Sresult)
             Exit For
         Next
