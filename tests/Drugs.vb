@@ -1,7 +1,7 @@
 ' Issue 7: the drug master's jobs, run from mainF's menu: DrugImportF (new-drug import from the web
 ' or the editor, price changes) and DrugUpdateF (drug, general-name and English updates), against
 ' the update-site stand-in (stubs/UpdateSiteServer) serving the files made here under sites/<host>/,
-' on a drug database that MAKE_DRUGDATA makes afresh for each test.
+' on the drug database of the shared TestDb, made afresh for each test.
 Public Class DrugsTests
     Implements IDisposable
 
@@ -15,9 +15,9 @@ Public Class DrugsTests
 
     ' The site's text files (Shift_JIS, as the code reads them) and the server, once.
     Shared Sub New()
-        Site(Sdrug & "drug/drug1.txt", "TADR,620000101,1,033,0,20991231,15.5,新薬テスト錠１０ｍｇ,", "TADR,610000001,1,033,0,,9.9,別名錠,")
+        Site(Sdrug & "drug/drug1.txt", "TADR,620000101,1,033,0,20991231,15.5,新薬テスト錠１０ｍｇ,", "TADR,620000001,1,033,0,,9.9,別名錠,")
         Site(Sdrug & "drug/drug2.txt", "TADR2,620000201,新薬テスト散１％,ｼﾝﾔｸﾃｽﾄｻﾝ,3,8.2,1149999B1020,1,,")
-        Site(Sdrug & "update_drug/YakkaChange.dat", "610000001,既存薬Ａ錠,12.5,10.1", "999999999,未登録薬,10,9", "")
+        Site(Sdrug & "update_drug/YakkaChange.dat", "620000001,アムロジピン錠５ｍｇ,12.5,10.1", "999999999,未登録薬,10,9", "")
         Site(Supd & "Update_general.dat", "内,2149039F1ZZZ,【般】テスト錠１０ｍｇ,テスト成分,１０ｍｇ,,,10.1,3",
              "内,2171014F2ZZZ,【般】コード変更錠,変更成分,５ｍｇ,,,5.6,1", "内,6132001M1ZZZ,【般】新一般名カプセル,新成分,２５０ｍｇ,,,30.2,1",
              "内,1149019C1020,非ZZZ錠,非成分,１ｍｇ,,,1,1")
@@ -27,17 +27,15 @@ Public Class DrugsTests
         Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:" & Server.Port)
     End Sub
 
-    ' Each test: the main window, an empty Temporary folder and a new drug database holding
-    ' 既存薬Ａ錠 (610000001).
+    ' Each test: TestDb's databases (drugs 620000001-4, general name 1149019F1ZZZ) and an empty
+    ' Temporary folder.
     Public Sub New()
-        TestStart.MainForm()
+        TestDb.Make()
+        Sdb = IniB.SdrugDB_Sien
         Stemp = mainB.SinfoDir & "/TaData/Temporary/"
         For Each Sfile As String In Directory.GetFiles(Stemp)
             File.Delete(Sfile)
         Next
-        Sdb = IniB.SdrugDB_Sien
-        MakeDrugDb(Sdb)
-        AddDrug(Sdb, "610000001", "既存薬Ａ錠")
         Dialogs.Answer()
     End Sub
 
@@ -45,6 +43,7 @@ Public Class DrugsTests
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If TypeOf frm Is DrugImportF OrElse TypeOf frm Is DrugUpdateF Then frm.Close()
         Next
+        TestDb.Restore()
     End Sub
 
     ' drug1.txt (TADR: code,data,unit,-,transitional date,price,name) and drug2.txt (TADR2: code,
@@ -55,7 +54,7 @@ Public Class DrugsTests
         frm.auto_hensyuB.PerformClick()
         Assert.Equal("新薬テスト錠10mg|15.5|33|20991231|1|100", Q("SELECT D_name,D_yakka,D_tani,D_keikaDate,D_data,D_taiRevise FROM DrugDatas WHERE D_ID='620000101'"))
         Assert.Equal("新薬テスト散１％|8.2|3|ｼﾝﾔｸﾃｽﾄｻﾝ|1149999B1020|1|", Q("SELECT D_name,D_yakka,D_tani,D_kana,D_kizyunCode,D_data,D_keikaDate FROM DrugDatas WHERE D_ID='620000201'"))
-        Assert.Equal("既存薬Ａ錠", Q("SELECT D_name FROM DrugDatas WHERE D_ID='610000001'"))
+        Assert.Equal("アムロジピン錠5mg", Q("SELECT D_name FROM DrugDatas WHERE D_ID='620000001'"))
         Assert.Equal("追加 　620000101 新薬テスト錠10mg" & vbLf & "追加 　620000201 新薬テスト散１％", Log(frm))
         Assert.Contains("新薬テスト散１％", TestStart.MainForm().cons_drugCO0.Items.Cast(Of Object).Select(Function(o) o.ToString))
         Assert.Equal({"新規医薬品のインポートが終了しました。"}, Dialogs.Shown)
@@ -75,10 +74,10 @@ Public Class DrugsTests
     <Fact>
     Public Sub ManualImportInsertsTheEditorsOldFormatRecords()
         Dim frm As DrugImportF = OpenImport()
-        frm.dataRT.Text = "TADR,620000301,1,033,0,,5.5,手動錠," & vbCrLf & "TADR,610000001,1,033,0,,9.9,別名錠," & vbCrLf
+        frm.dataRT.Text = "TADR,620000301,1,033,0,,5.5,手動錠," & vbCrLf & "TADR,620000001,1,033,0,,9.9,別名錠," & vbCrLf
         frm.hensyuB.PerformClick()
         Assert.Equal("手動錠|5.5|33||100|0|0||0", Q("SELECT D_name,D_yakka,D_tani,D_rese_code,D_taiRevise,D_saiyou,DataFlug,D_text5,D_double5 FROM DrugDatas WHERE D_ID='620000301'"))
-        Assert.Equal("既存薬Ａ錠", Q("SELECT D_name FROM DrugDatas WHERE D_ID='610000001'"))
+        Assert.Equal("アムロジピン錠5mg", Q("SELECT D_name FROM DrugDatas WHERE D_ID='620000001'"))
         Assert.Equal("追加 　620000301 手動錠", Log(frm))
     End Sub
 
@@ -105,7 +104,7 @@ Public Class DrugsTests
         File.Copy(Path.Combine(Ssite, Sdrug & "update_drug/YakkaChange.dat"), Stemp & "YakkaChange.dat")
         Dim frm As DrugImportF = OpenImport()
         frm.value_updateB.PerformClick()
-        Assert.Equal("12.5|10.1|" & Format(Now, "yyyyMMdd"), Q("SELECT D_yakka,D_oldYakka,D_henkouDate FROM DrugDatas WHERE D_ID='610000001'"))
+        Assert.Equal("12.5|10.1|" & Format(Now, "yyyyMMdd"), Q("SELECT D_yakka,D_oldYakka,D_henkouDate FROM DrugDatas WHERE D_ID='620000001'"))
         Assert.Equal("999999999 　未登録薬　　医薬品データベースに、対象医薬品が見つかりません。" & vbLf & " 　　　医薬品データベースに、対象医薬品が見つかりません。", Log(frm))
         Assert.False(File.Exists(Stemp & "YakkaChange.dat"))
     End Sub
@@ -155,7 +154,7 @@ Public Class DrugsTests
         Assert.Equal({"610000003|新03|new.jpg|新説明||20.5|2", "610000021|新21|old.jpg|旧説明||20.5|2", "610000022|新22|old.jpg|新説明||20.5|2",
                       "610000023|新23|new.jpg|旧説明||20.5|2", "610000024|新24|new.jpg|新説明||20.5|2", "610000031|旧31|old.jpg||20250331|10.5|3",
                       "610000032|旧32|old.jpg|||10.5|0", "620000041|旧コード錠||||10.5|4"},
-                     Sql.Rows(Sdb, "SELECT D_ID,D_name,D_picture,I_cust_sayou,D_keikaDate,D_yakka,DataFlug FROM DrugDatas WHERE D_ID<>'610000001' ORDER BY D_ID"))
+                     Sql.Rows(Sdb, "SELECT D_ID,D_name,D_picture,I_cust_sayou,D_keikaDate,D_yakka,DataFlug FROM DrugDatas WHERE D_ID NOT LIKE '62000000_' ORDER BY D_ID"))
         Assert.Equal("2 更新　　 　610000003 新03" & vbLf & "2 部分更新 　610000021 新21" & vbLf & "2 部分更新 　610000022 新22" & vbLf & "2 部分更新 　610000023 新23" & vbLf &
                      "2 更新　　 　610000024 新24" & vbLf & "3 経過措置 　610000031 旧31" & vbLf & "4 ID変更　 　620000041 旧コード錠", Log(frm))
     End Sub
@@ -179,8 +178,8 @@ Public Class DrugsTests
     ' abolished with today's date, and an exception it no longer lists is hidden.
     <Fact>
     Public Sub PendingGeneralUpdateTakesOnlyZZZCodesAndDatesAbolitions()
-        Sql.Exec(Sdb, "INSERT INTO DrugGenerals (G_ID,G_name,G_Lowyakka,G_Flug) VALUES ('2149039F1ZZZ','【般】テスト錠10',0,0),('2171014F1ZZZ','【般】コード変更錠',0,0),('3999999X1ZZZ','【般】廃止錠',0,0)",
-                 "INSERT INTO ExceptionGenerals (EG_generalCode,EG_kizyunCode,EG_hyouzi) VALUES ('3999999X1ZZZ','3999999X1010','1')")
+        Sql.Exec(Sdb, "INSERT INTO DrugGenerals (G_ID,G_name,G_Lowyakka,G_Flug) VALUES ('2149039F1ZZZ','【般】テスト錠10',0,0),('2171014F1ZZZ','【般】コード変更錠',0,0)",
+                 "INSERT INTO ExceptionGenerals (EG_generalCode,EG_kizyunCode,EG_hyouzi) VALUES ('1149019F1ZZZ','1149019F1010','1')")
         File.Copy(Path.Combine(Ssite, Supd & "Update_general.dat"), Stemp & "Update_general.dat")
         File.Copy(Path.Combine(Ssite, Supd & "Update_exception.dat"), Stemp & "Update_exception.dat")
         Dialogs.Answer()
@@ -188,11 +187,11 @@ Public Class DrugsTests
         Assert.StartsWith("一般名データ更新用ファイルが存在すします。", Dialogs.Shown(0))
         Dim frm As DrugUpdateF = Application.OpenForms.OfType(Of DrugUpdateF).Single()
         frm.kousinB.PerformClick()
-        Assert.Equal({"2149039F1ZZZ|【般】テスト錠10mg|3|", "2171014F2ZZZ|【般】コード変更錠|4|", "3999999X1ZZZ|【般】廃止錠|0|" & Format(Now, "yyyyMMdd"), "6132001M1ZZZ|【般】新一般名カプセル|2|"},
+        Assert.Equal({"1149019F1ZZZ|【般】ロキソプロフェンNa錠60mg|0|" & Format(Now, "yyyyMMdd"), "2149039F1ZZZ|【般】テスト錠10mg|3|", "2171014F2ZZZ|【般】コード変更錠|4|", "6132001M1ZZZ|【般】新一般名カプセル|2|"},
                      Sql.Rows(Sdb, "SELECT G_ID,G_name,G_Flug,G_haisiDate FROM DrugGenerals ORDER BY G_ID"))
-        Assert.Equal("3999999X1010|", Q("SELECT EG_kizyunCode,EG_hyouzi FROM ExceptionGenerals WHERE EG_generalCode='3999999X1ZZZ'"))
+        Assert.Equal("1149019F1010|", Q("SELECT EG_kizyunCode,EG_hyouzi FROM ExceptionGenerals WHERE EG_generalCode='1149019F1ZZZ'"))
         Assert.Equal("", Q("SELECT EG_ID FROM ExceptionGenerals WHERE EG_kizyunCode='1149019C1020'"))
-        Assert.Contains("0 廃止 　3999999X1ZZZ 【般】廃止錠", Log(frm))
+        Assert.Contains("0 廃止 　1149019F1ZZZ 【般】ロキソプロフェンNa錠60mg", Log(frm))
         Assert.Contains("4 ID変更　 　2171014F2ZZZ 【般】コード変更錠", Log(frm))
     End Sub
 
@@ -201,7 +200,7 @@ Public Class DrugsTests
     Public Sub EnglishUpdateDownloadsAndAppliesTheEnglishFiles()
         Dim Sfile As String = Path.Combine(Ssite, Seng & "UpdateEng_drDB.mdb")
         MakeDrugDb(Sfile)
-        AddDrug(Sfile, "610000001", "既存薬Ａ錠", "D_engl_name", "Kizon A Tab", "I_engl_sayou", "Lowers blood pressure.", "D_engl_tani", "tab")
+        AddDrug(Sfile, "620000001", "アムロジピン錠5mg", "D_engl_name", "Amlodipine 5mg Tab", "I_engl_sayou", "Lowers blood pressure.", "D_engl_tani", "tab")
         AddDrug(Sfile, "699999999", "なし錠", "D_engl_name", "None Tab")
         If File.Exists(IniB.SyouhouDB) Then File.Delete(IniB.SyouhouDB)
         mainB.MakeYouhouDbMain()
@@ -209,8 +208,8 @@ Public Class DrugsTests
         Dim frm As DrugUpdateF = OpenUpdate()
         frm.Engl_downB.PerformClick()
         frm.kousinB.PerformClick()
-        Assert.Equal("610000001|Kizon A Tab|Lowers blood pressure.|tab", Q("SELECT D_ID,D_engl_name,I_engl_sayou,D_engl_tani FROM DrugDatas"))
-        Assert.Equal("英語説明文インポート　　 　610000001 既存薬Ａ錠", Log(frm))
+        Assert.Equal("620000001|Amlodipine 5mg Tab|Lowers blood pressure.|tab", Q("SELECT D_ID,D_engl_name,I_engl_sayou,D_engl_tani FROM DrugDatas WHERE D_engl_name<>''"))
+        Assert.Equal("英語説明文インポート　　 　620000001 アムロジピン錠5mg", Log(frm))
         Assert.Equal("内服|Oral,外用|", Q("SELECT NA_naiyou,NA_english FROM naifukus ORDER BY NA_sort", IniB.SyouhouDB))
         Assert.Equal("after meals", Q("SELECT HO_english FROM hous", IniB.SyouhouDB))
         Assert.False(File.Exists(Stemp & "UpdateEng_drDB.mdb") OrElse File.Exists(Stemp & "JpEnYouhou.txt"))
