@@ -21,6 +21,7 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
@@ -42,6 +43,7 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.qrM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.drugImportM = New System.Windows.Forms.ToolStripMenuItem
         Me.drugUpdateM = New System.Windows.Forms.ToolStripMenuItem
@@ -64,7 +66,7 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.drugImportM, Me.drugUpdateM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.qrM, Me.drugImportM, Me.drugUpdateM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
         '
@@ -77,6 +79,11 @@ Partial Class mainF
         '
         Me.drugUpdateM.Name = "drugUpdateM"
         Me.drugUpdateM.Text = "医薬品データベース更新"
+        '
+        'qrM
+        '
+        Me.qrM.Name = "qrM"
+        Me.qrM.Text = "処方箋QRコード"
         '
         'endM
         '
