@@ -5,13 +5,13 @@
 ' <root>/<host>/<path> (404 when there is none).
 ' Start: mono UpdateSiteServer.exe <root> [port]   (port 8118 when none is given)
 Public Class UpdateSiteServer
-    Private Slistener As Net.Sockets.TcpListener
+    Private listener As Net.Sockets.TcpListener
     Private Sroot As String
 
     Public Sub New(ByVal Sfolder As String, ByVal Iport As Integer)
         Sroot = Sfolder
-        Slistener = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, Iport)
-        Slistener.Start()
+        listener = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, Iport)
+        listener.Start()
         Dim th As New Threading.Thread(AddressOf Serve)
         th.IsBackground = True
         th.Start()
@@ -19,19 +19,19 @@ Public Class UpdateSiteServer
 
     Public ReadOnly Property Port As Integer
         Get
-            Return CType(Slistener.LocalEndpoint, Net.IPEndPoint).Port
+            Return CType(listener.LocalEndpoint, Net.IPEndPoint).Port
         End Get
     End Property
 
     Public Sub [Stop]()
-        Slistener.Stop()
+        listener.Stop()
     End Sub
 
     Private Sub Serve()
         Do
             Dim client As Net.Sockets.TcpClient
             Try
-                client = Slistener.AcceptTcpClient()
+                client = listener.AcceptTcpClient()
             Catch ex As Exception
                 Exit Sub
             End Try
