@@ -10,6 +10,10 @@ Module VDbasB
     Public Ireki_entry_No As Integer = 0
     Public Breki_open As Boolean = False
     Public IsougoShow As Integer = 1
+    ' The rows of the hit window (DX_sougoF.sougoBunPA) that KinkiHitShowVD adds, by hit number.
+    Public hitT_ctr(), syouzyouT_ctr(), sayouT_ctr(), yakuT_ctr() As TextBox
+    ' True when KinkiDrugCheckVD found no hit; a contraindication hit sets it False.
+    Public Bsougo_nasi As Boolean
 
     ''' <summary>
     ''' Iflug 1 appends one CSV line: the time in the current culture's general date/time pattern,
@@ -604,9 +608,9 @@ ErrorHandle:
         ' SougoGenericYJ_Read.
         For igrp As Integer = 0 To UBound(Ssougo_YJ)
             For k = 0 To UBound(Sdrug, 2)
-                If Ssougo_YJ(igrp) = Sdrug(0, k) Then
+                If Ssougo_YJ(igrp) = Left(Sdrug(0, k), 9) Then
                     ReDim Preserve Skizoku_gene(1, retc)
-                    Skizoku_gene(0, retc) = Sdrug(0, k)
+                    Skizoku_gene(0, retc) = Ssougo_YJ(igrp)
                     Skizoku_gene(1, retc) = Sdrug(1, k)
                     retc += 1
                 End If
@@ -630,7 +634,7 @@ ErrorHandle:
             ' later entry is passed over until the pointer reaches that entry.
             If Sreadline(2) = Skizoku_gene(0, KDrec_suu) Then
                 For k = 0 To UBound(Sdrug, 2)
-                    If Sreadline(6) = Sdrug(0, k) Then
+                    If Sreadline(6) = Left(Sdrug(0, k), 9) Then
                         ReDim Preserve Skinki_gene_drug(7, i)
                         Skinki_gene_drug(0, i) = Sreadline(2)
                         Skinki_gene_drug(1, i) = Skizoku_gene(1, KDrec_suu)
