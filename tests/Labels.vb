@@ -6,6 +6,7 @@ Imports System.Reflection
 ' PreviewPrintController on mainB.PrinDocu; under Mono even a preview needs an installed printer
 ' (cups with printer-driver-cups-pdf). The preview pages are 96 pixels to the inch.
 Public Class LabelsTests
+    Implements IDisposable
     Private Shared ReadOnly Blue As Color = Color.FromArgb(255, 0, 0, 255)
 
     Private Shared Function OpenLabel() As labelF
@@ -46,11 +47,7 @@ Public Class LabelsTests
         Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer (cups, printer-driver-cups-pdf)")
         Dim pc As New PreviewPrintController
         mainB.PrinDocu.PrintController = pc
-        ' Closes the message boxes of a failed print.
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.GetType().DeclaringType Is GetType(MessageBox)).ToList().ForEach(Sub(m) m.Close())
         b.PerformClick()
-        t.Dispose()
         Return pc.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).ToArray()
     End Function
 
@@ -120,8 +117,6 @@ Public Class LabelsTests
         Assert.Equal("14", f.ts_font_sizeCO.Text)
         Assert.Equal(Color.Red.ToArgb, f.ts_fore_colorT.BackColor.ToArgb)
         Assert.Equal("横向き印刷", f.ts_print_turnCO.Text)
-        f.ts_print_turnCO.Text = "縦向き印刷"
-        f.Close()
     End Sub
 
     ' Typing a layout redraws the grid once every box is valid (the mended test), and Form.dat is
@@ -147,7 +142,6 @@ Public Class LabelsTests
         Assert.Equal(2, Cells(f).GetUpperBound(0))
         f.label_delB.PerformClick()
         Assert.DoesNotContain("試験12面", f.labelLI.Items.Cast(Of String))
-        f.Close()
     End Sub
 
     ' A click toggles one cell; a shift-click marks the rectangle from the last click, either way.
@@ -167,7 +161,6 @@ Public Class LabelsTests
             Next
         Next
         Assert.Equal("14", c(1, 0).Text)
-        f.Close()
     End Sub
 
     ' The marked cells are numbered down the columns from the start number: 8 and 9 in the first
@@ -188,8 +181,6 @@ Public Class LabelsTests
         Assert.True(p(0).Width > p(0).Height)
         Assert.True(Ink(p(0), 13.2, 167, 21.25, 38.1) > 0)
         Assert.Equal(0, Ink(p(0), 13.2, 13.2, 100, 100))
-        f.ts_print_turnCO.Text = "縦向き印刷"
-        f.Close()
     End Sub
 
     ' Unlicensed, the printer named in the settings is not taken (with none chosen, nothing
@@ -202,7 +193,9 @@ Public Class LabelsTests
         Try
             IniB.Spr_name(5) = Sprinter
             mainB.PrinDocu.PrinterSettings.PrinterName = ""
+            Dialogs.Answer("OK", "OK")
             Assert.Empty(Pages(f.ts_printB))
+            Assert.Equal("ラベルの印刷に失敗しました。", Dialogs.Shown.Last())
             Assert.Equal("", mainB.PrinDocu.PrinterSettings.PrinterName)
             mainB.Igrade = 2
             Assert.Single(Pages(f.ts_printB))
@@ -211,51 +204,48 @@ Public Class LabelsTests
             mainB.Igrade = 0
             IniB.Spr_name(5) = ""
             mainB.PrinDocu.PrinterSettings.PrinterName = Sprinter
-            f.Close()
         End Try
     End Sub
 
-    ' The current prescription: RP 0 内服 7 days, RP 1 外用; the template named after RP 0's 用法.
-    Private Shared Function DrugBag(ByVal Sdays As String) As DX_yakutaiF
-        InsuDataB.IpresNo = 0
-        InsuDataB.Scust_pres_name(0) = "試験 花子"
-        InsuDataB.Scons_pres_date(0) = "2024/05/01"
-        InsuDataB.Izai_array_suu(0) = 1
-        InsuDataB.Idrug_array_suu(0) = 1
-        ReDim InsuDataB.Spres_zai(2, 9, 1), InsuDataB.Spres_drug(2, 12, 1), InsuDataB.Sdrug_pres_Data(2, 4, 1)
-        For i As Integer = 0 To 1
-            InsuDataB.Spres_zai(0, 0, i) = "R" & i
-            InsuDataB.Spres_drug(0, 0, i) = "R" & i
-        Next
-        InsuDataB.Spres_zai(0, 6, 0) = "内服"
-        InsuDataB.Spres_zai(0, 7, 0) = "1,試験毎食後"
-        InsuDataB.Spres_zai(0, 5, 0) = Sdays
-        InsuDataB.Spres_zai(0, 6, 1) = "外用"
-        InsuDataB.Spres_zai(0, 7, 1) = "2,1日2回"
-        InsuDataB.Spres_drug(0, 2, 1) = "25"
-        InsuDataB.Sdrug_pres_Data(0, 3, 1) = "g"
-        File.WriteAllText(mainB.SinfoDir & "/Label/rtf/試験毎食後.rtf", "{\rtf1 {\fonttbl{\f0 IPAGothic;}}\f0\fs40 *\par}")
-        調剤支援v16.My.MyProject.Forms.DX_yakutaiF.Close()
-        TestStart.MainForm().yakutaiM.PerformClick()
+    ' The current prescription: 山田花子 chosen on the main window (TestDb), whose latest
+    ' consultation has RPs 1日1回朝食後 (内服 14日), 1日3回毎食後 (内服) and 患部に塗布 (外用, 25g);
+    ' the drug-bag reference opened from the menu; a template "*" named after RP 0's 用法.
+    Private Shared Function DrugBag(ByVal f As labelF) As DX_yakutaiF
+        TestDb.Make()
+        Dim m As mainF = TestStart.MainForm()
+        DataHyouziB.SetCustComboDaHy(m.cons_custCO0, False, False, IniB.Bitti_combo, 1, "", 0)
+        m.cons_custCO0.SelectedItem = "山田花子"
+        m.cons_custCO0.GetType().GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.cons_custCO0, {EventArgs.Empty})
+        m.yakutaiM.PerformClick()
         Application.DoEvents()
-        Return 調剤支援v16.My.MyProject.Forms.DX_yakutaiF
+        Dim y As DX_yakutaiF = 調剤支援v16.My.MyProject.Forms.DX_yakutaiF
+        f.rtf_nameT.Text = y.y_youhouT(0).Text
+        f.rtf_saveB.PerformClick()
+        Return y
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestDb.Restore()
+        File.Delete(mainB.SinfoDir & "/Label/rtf/1日1回朝食後.rtf")
+        調剤支援v16.My.MyProject.Forms.labelF.Close()
+        調剤支援v16.My.MyProject.Forms.DX_yakutaiF.Close()
+    End Sub
 
     ' Dosage mode draws one label per checked row from the first marked cell, row by row, with
     ' "見本です" (more ink) while unlicensed; divided-dose mode prints the row's template on as many
     ' cells as its days.
     <Fact>
     Public Sub DrugBagLabelsPrintFromTheCheckedRows()
-        Dim y As DX_yakutaiF = DrugBag("3")
-        Assert.Equal("試験 花子", y.kihonT0.Text)
-        Assert.Equal("試験毎食後", y.y_youhouT(0).Text)
-        Assert.Equal("3", y.y_suuT(0).Text)
-        Assert.Equal("25g", y.y_okiT(1).Text)
-        Assert.Equal(2, UBound(y.l_youyouCH))
-        Dim f As labelF = Sheet65("")
+        Dim f As labelF = Sheet65("*")
+        Dim y As DX_yakutaiF = DrugBag(f)
+        Assert.Equal("山田花子", y.kihonT0.Text)
+        Assert.Equal("2024/05/20", y.kihonT1.Text)
+        Assert.Equal("内服 1日1回朝食後 14", y.y_zaiT(0).Text & " " & y.y_youhouT(0).Text & " " & y.y_suuT(0).Text)
+        Assert.Equal("外用 25g", y.y_zaiT(2).Text & " " & y.y_okiT(2).Text)
+        Assert.Equal(3, UBound(y.l_youyouCH))
         Mark(f, 1, 0)
         y.l_youyouCH(0).Checked = True
-        y.l_youyouCH(1).Checked = True
+        y.l_youyouCH(2).Checked = True
         Dim p() As Bitmap = Pages(f.ts_print_taiB)
         Assert.Single(p)
         Assert.True(Cell65(p(0), 1, 0) > 0 And Cell65(p(0), 2, 0) > 0)
@@ -265,23 +255,22 @@ Public Class LabelsTests
         mainB.NoPrivate = True
         Assert.True(Ink(p(0), 0, 0, 210, 100) > Ink(Plicensed(0), 0, 0, 210, 100))
         y.l_youyouCH(0).Checked = False
-        y.l_youyouCH(1).Checked = False
+        y.l_youyouCH(2).Checked = False
         y.l_bunhouCH(0).Checked = True
+        y.y_suuT(0).Text = "3"
         Mark(f, 3, 0)
         p = Pages(f.ts_print_taiB)
         Assert.Single(p)
         Assert.True(Cell65(p(0), 3, 0) > 0 And Cell65(p(0), 4, 0) > 0 And Cell65(p(0), 0, 1) > 0)
         Assert.Equal(0, Cell65(p(0), 1, 1) + Cell65(p(0), 2, 0))
-        f.Close()
-        y.Close()
     End Sub
 
     ' A page ends at the sheet's last cell: dosage labels go on at the first cell of the next page,
     ' and a divided-dose row longer than the sheet carries its remaining cells over.
     <Fact>
     Public Sub DrugBagLabelsBreakPagesAtTheLastCell()
-        Dim y As DX_yakutaiF = DrugBag("68")
-        Dim f As labelF = Sheet65("")
+        Dim f As labelF = Sheet65("*")
+        Dim y As DX_yakutaiF = DrugBag(f)
         Mark(f, 4, 12)
         y.l_youyouCH(0).Checked = True
         y.l_youyouCH(1).Checked = True
@@ -292,13 +281,12 @@ Public Class LabelsTests
         y.l_youyouCH(0).Checked = False
         y.l_youyouCH(1).Checked = False
         y.l_bunhouCH(0).Checked = True
+        y.y_suuT(0).Text = "68"
         Mark(f, 0, 0)
         p = Pages(f.ts_print_taiB)
         Assert.Equal(2, p.Length)
         Assert.True(Cell65(p(0), 4, 12) > 0 And Cell65(p(1), 2, 0) > 0)
         Assert.Equal(0, Cell65(p(1), 3, 0) + Cell65(p(1), 0, 1))
-        f.Close()
-        y.Close()
     End Sub
 
     ' PrintFontLen shrinks the font until the text fits the width; PrintFontDel cuts characters
