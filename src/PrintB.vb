@@ -20,8 +20,11 @@ Module PrintB
     ''' Sets the paper. Ipaper 1 is A4, the label sheets' paper and the only one the callers use
     ''' (sizes in hundredths of an inch). Landscape gives the sheet as it lies, 297 mm across, which
     ''' the printer and Mono's print preview (it ignores PageSettings.Landscape) both take as it is.
+    ''' Mono's print preview leaves its controller in the document, where every later print and
+    ''' preview would go: the document gets a plain one back.
     ''' </summary>
     Public Sub PapersSizePrint(ByVal Ipaper As Integer, ByVal Blandscape As Boolean)
+        If TypeOf mainB.PrinDocu.PrintController Is PrintControllerWithStatusDialog Then mainB.PrinDocu.PrintController = New Printing.StandardPrintController
         If Blandscape Then
             mainB.PrinDocu.DefaultPageSettings.PaperSize = New Printing.PaperSize("A4", 1169, 827)
         Else

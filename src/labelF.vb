@@ -451,6 +451,9 @@ Public Class labelF
         ' Each assignment raises tack_setT_TextChanged. Once all nine boxes hold valid values, the
         ' grid is rebuilt from a mix of new and old fields after each one. label_nameT is set
         ' first so that DataYomi reads the new name.
+        ' The last box is emptied first, so that DataYomi (which reads every box back into the
+        ' fields) runs only at its assignment, with the whole new record in the boxes.
+        tack_setT8.Text = ""
         tack_setT0.Text = SH_Lsuu_x
         tack_setT1.Text = SH_Lsuu_y
         tack_setT2.Text = SI_offset_x

@@ -119,8 +119,8 @@ Public Class LabelsTests
         Assert.Equal("横向き印刷", f.ts_print_turnCO.Text)
     End Sub
 
-    ' Typing a layout redraws the grid once every box is valid (the mended test), and Form.dat is
-    ' read back in the encoding it was written in (the name stays "試験12面").
+    ' Typing a layout redraws the grid once every box is valid (the mended test); choosing a saved
+    ' one over another loads all of it; Form.dat is read back in the encoding it was written in.
     <Fact>
     Public Sub TypedSheetLayoutRedrawsIsSavedChosenAndDeleted()
         Dim f As labelF = OpenLabel()
@@ -135,11 +135,11 @@ Public Class LabelsTests
         f.label_saveB.PerformClick()
         Assert.Contains("試験12面,3,4,10,20,60,40,56,5,2,", File.ReadAllText(mainB.SinfoDir & "/Label/label/Form.dat"))
         Assert.Contains("試験12面", f.labelLI.Items.Cast(Of String))
-        f.label_clearB.PerformClick()
+        Layout(f, "5", "13", "4.9", "13.2", "38.1", "21.25", "36", "2.5", "0")
         f.labelLI.SelectedItem = "試験12面"
         Click(f.labelLI)
-        Assert.Equal("60", f.tack_setT4.Text)
-        Assert.Equal(2, Cells(f).GetUpperBound(0))
+        Assert.Equal("3 4 10 20 60 40 56 5 2", String.Join(" ", Enumerable.Range(0, 9).Select(Function(i) f.Controls.Find("tack_setT" & i, True)(0).Text)))
+        Assert.Equal(3, Cells(f).GetUpperBound(1))
         f.label_delB.PerformClick()
         Assert.DoesNotContain("試験12面", f.labelLI.Items.Cast(Of String))
     End Sub
