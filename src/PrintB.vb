@@ -2,7 +2,7 @@
 ''' Printing helpers of the label printing (labelF): the printer, paper source and paper of the
 ''' shared mainB.PrinDocu, x positions for centred and right-aligned text, and the label's rich text.
 ''' </summary>
-Module PrintB
+Partial Module PrintB
 
     ''' <summary>Chooses the installed printer of that name; a name not installed (or none set) keeps the printer as it is.</summary>
     Public Sub SetPrinterPrint(ByVal Sname As String)
