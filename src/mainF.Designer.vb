@@ -24,6 +24,10 @@ Partial Class mainF
     Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents labelM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "labelM", .Text = "ラベル印刷"}
+    Friend WithEvents yakutaiM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "yakutaiM", .Text = "薬袋参照"}
     Friend WithEvents epsM, QRcodeM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -47,6 +51,8 @@ Partial Class mainF
         Me.qrM = New System.Windows.Forms.ToolStripMenuItem
         Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugImportM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugUpdateM = New System.Windows.Forms.ToolStripMenuItem
         Me.epsM = New System.Windows.Forms.ToolStripMenuItem
         Me.QRcodeM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
@@ -71,7 +77,7 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.epsM, Me.QRcodeM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.epsM, Me.QRcodeM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
         '
@@ -83,6 +89,16 @@ Partial Class mainF
         Me.sougoRekiM.Text = "相互作用の確認（過去1年の調剤を含む）"
         Me.sougoDrugM.Name = "sougoDrugM"
         Me.sougoDrugM.Text = "医薬品の相互作用"
+        '
+        'drugImportM
+        '
+        Me.drugImportM.Name = "drugImportM"
+        Me.drugImportM.Text = "新薬価品インポート"
+        '
+        'drugUpdateM
+        '
+        Me.drugUpdateM.Name = "drugUpdateM"
+        Me.drugUpdateM.Text = "医薬品データベース更新"
         '
         'qrM
         '

@@ -17,6 +17,14 @@ Public Class mainF
         DataHyouziB.SetDrugGeneralComboDaHy(cons_drugCO3, IniB.Bitti_combo, 1, "")
     End Sub
 
+    Private Sub drugImportM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugImportM.Click
+        DrugImportF.Show()
+    End Sub
+
+    Private Sub drugUpdateM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugUpdateM.Click
+        DrugUpdateF.Show()
+    End Sub
+
     ''' <summary>
     ''' Enter searches the patient box as the other patient boxes do: a date by birth date, a number
     ''' by patient ID, kana by furigana, anything else by name. No hit says so in the box, one hit
@@ -148,6 +156,14 @@ Public Class mainF
 
     Private Sub loginM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles loginM.Click
         PassWordF.ShowDialog()
+    End Sub
+
+    Private Sub labelM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelM.Click
+        labelF.Show()
+    End Sub
+
+    Private Sub yakutaiM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles yakutaiM.Click
+        DX_yakutaiF.Show()
     End Sub
 
     ''' <summary>The electronic prescription screen (epsF): requests out, replies in, as files.</summary>
