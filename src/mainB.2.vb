@@ -19,6 +19,10 @@ Partial Module mainB
 	Public NoPrivate As Boolean
 	''' <summary>The shared PrintDocument of the label printing.</summary>
 	Public PrinDocu As New System.Drawing.Printing.PrintDocument
+	''' <summary>True while a batch list is being built (oqsF, epsF): each patient chosen is added to it.</summary>
+	Public Bqualification_flug As Boolean
+	''' <summary>True once the user chose not to be told again that the mirror database can't be reached.</summary>
+	Public Bmirror_msg As Boolean
 
     'DB履歴データのコピー
     Public Function CopyDbYakureki(ByVal Soldname As String, ByVal Snew_dbfilename As String) As Boolean

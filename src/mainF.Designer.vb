@@ -21,6 +21,7 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents oqsJobM, oqsM, oqsCustM, oqsCustDataM, oqsKaoM, oqsResM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -37,6 +38,12 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsJobM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsCustM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsCustDataM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsKaoM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsResM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
@@ -51,9 +58,25 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.oqsJobM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'oqsJobM
+        '
+        Me.oqsJobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.oqsM, Me.oqsCustM, Me.oqsCustDataM, Me.oqsKaoM, Me.oqsResM})
+        Me.oqsJobM.Name = "oqsJobM"
+        Me.oqsJobM.Text = "オンライン資格確認"
+        Me.oqsM.Name = "oqsM"
+        Me.oqsM.Text = "資格確認・照会番号・一括照会・薬剤情報・特定健診"
+        Me.oqsCustM.Name = "oqsCustM"
+        Me.oqsCustM.Text = "現在の患者の資格確認（更新）"
+        Me.oqsCustDataM.Name = "oqsCustDataM"
+        Me.oqsCustDataM.Text = "現在の患者の資格確認（患者データへ）"
+        Me.oqsKaoM.Name = "oqsKaoM"
+        Me.oqsKaoM.Text = "顔認証の結果を取り込む"
+        Me.oqsResM.Name = "oqsResM"
+        Me.oqsResM.Text = "資格確認の結果を取り込む"
         '
         'endM
         '

@@ -11,6 +11,7 @@ Public Class mainF
         Next
         IniB.INI_READ()
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
+        oqsB.ReadOqsCode()
     End Sub
 
     ''' <summary>Asks for a database file; "" when cancelled.</summary>
@@ -42,6 +43,44 @@ Public Class mainF
         If sender Is dbRekiM Then mainB.CopyDbYakureki(Sold, Snew)
         If sender Is dbYouhouCopyM Then mainB.CopyDbYouhou(Sold, Snew)
         MsgBox(sender.Text & "が終了しました。")
+    End Sub
+
+    ''' <summary>
+    ''' The online qualification screen (oqsF); each patient chosen there joins its batch list.
+    ''' </summary>
+    Private Sub oqsM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsM.Click
+        mainB.Bqualification_flug = True
+        oqsF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The current patient's qualification: oqsCustF writes the request and reads the reply when it
+    ''' comes; IoqsCall 2 updates the patient there, 1 fills the patient form from the reply.
+    ''' </summary>
+    Private Sub oqsCustM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsCustM.Click, oqsCustDataM.Click
+        Dim F As oqsCustF = oqsCustF
+        oqsB.IoqsCall = If(sender Is oqsCustDataM, 1, 2)
+        AddHandler F.FormClosing, AddressOf oqsCustF_FormClosing
+        F.ShowDialog()
+        RemoveHandler F.FormClosing, AddressOf oqsCustF_FormClosing
+    End Sub
+
+    ' IoqsCall 1: as oqsCustF closes, before it lets the reply go, the reply fills CustDataF.
+    Private Sub oqsCustF_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        If oqsB.IoqsCall <> 1 OrElse oqsB.SlevelData Is Nothing OrElse oqsB.SlevelData.GetUpperBound(0) < 20 Then Exit Sub
+        oqsB.Cust_SyoriOQS()
+        CustDataF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Takes in the newest qualification reply of the face-recognition terminal's folder (oqsKaoM)
+    ''' or of the in folder (oqsResM) and matches its patient to the database (OQSCustSyori).
+    ''' </summary>
+    Private Sub oqsTakeM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsKaoM.Click, oqsResM.Click
+        If Not oqsB.ReadResOQS(IO.Directory.GetFiles(If(sender Is oqsKaoM, IniB.Skao_folderOQS, IniB.Sin_folderOQS), "OQSsiquc01res_*.xml").Max()) Then Exit Sub
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        oqsB.OQSCustSyori(con, 0)
+        mainB.CloseNewTyouzaiCON(con)
     End Sub
 
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
