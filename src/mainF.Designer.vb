@@ -22,9 +22,16 @@ Partial Class mainF
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents oqsJobM, oqsM, oqsCustM, oqsCustDataM, oqsKaoM, oqsResM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents labelM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "labelM", .Text = "ラベル印刷"}
+    Friend WithEvents yakutaiM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "yakutaiM", .Text = "薬袋参照"}
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sougoM, sougoRekiM, sougoDrugM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cons_custCO0, cons_drugCO0, cons_drugCO2, cons_drugCO3 As System.Windows.Forms.ComboBox
     Friend WithEvents custL As System.Windows.Forms.Label
     Friend WithEvents kaoFitLI As System.Windows.Forms.ListBox
@@ -47,9 +54,16 @@ Partial Class mainF
         Me.oqsCustDataM = New System.Windows.Forms.ToolStripMenuItem
         Me.oqsKaoM = New System.Windows.Forms.ToolStripMenuItem
         Me.oqsResM = New System.Windows.Forms.ToolStripMenuItem
+        Me.qrM = New System.Windows.Forms.ToolStripMenuItem
+        Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugImportM = New System.Windows.Forms.ToolStripMenuItem
+        Me.drugUpdateM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
+        Me.sougoM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoRekiM = New System.Windows.Forms.ToolStripMenuItem
+        Me.sougoDrugM = New System.Windows.Forms.ToolStripMenuItem
         Me.cons_custCO0 = New System.Windows.Forms.ComboBox
         Me.cons_drugCO0 = New System.Windows.Forms.ComboBox
         Me.cons_drugCO2 = New System.Windows.Forms.ComboBox
@@ -67,9 +81,38 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.oqsJobM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.oqsJobM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'sougoM, sougoRekiM, sougoDrugM
+        '
+        Me.sougoM.Name = "sougoM"
+        Me.sougoM.Text = "相互作用の確認"
+        Me.sougoRekiM.Name = "sougoRekiM"
+        Me.sougoRekiM.Text = "相互作用の確認（過去1年の調剤を含む）"
+        Me.sougoDrugM.Name = "sougoDrugM"
+        Me.sougoDrugM.Text = "医薬品の相互作用"
+        '
+        'drugImportM
+        '
+        Me.drugImportM.Name = "drugImportM"
+        Me.drugImportM.Text = "新薬価品インポート"
+        '
+        'drugUpdateM
+        '
+        Me.drugUpdateM.Name = "drugUpdateM"
+        Me.drugUpdateM.Text = "医薬品データベース更新"
+        '
+        'qrM
+        '
+        Me.qrM.Name = "qrM"
+        Me.qrM.Text = "処方箋QRコード"
+        '
+        'loginM
+        '
+        Me.loginM.Name = "loginM"
+        Me.loginM.Text = "記録者ログイン"
         '
         'oqsJobM
         '

@@ -18,6 +18,14 @@ Public Class mainF
         DataHyouziB.SetDrugGeneralComboDaHy(cons_drugCO3, IniB.Bitti_combo, 1, "")
     End Sub
 
+    Private Sub drugImportM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugImportM.Click
+        DrugImportF.Show()
+    End Sub
+
+    Private Sub drugUpdateM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugUpdateM.Click
+        DrugUpdateF.Show()
+    End Sub
+
     ''' <summary>
     ''' Enter searches the patient box as the other patient boxes do: a date by birth date, a number
     ''' by patient ID, kana by furigana, anything else by name. No hit says so in the box, one hit
@@ -133,6 +141,68 @@ Public Class mainF
         Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
         oqsB.OQSCustSyori(con, 0)
         mainB.CloseNewTyouzaiCON(con)
+    End Sub
+
+    ''' <summary>
+    ''' Checks the current prescription and the patient's concomitant drugs for interactions
+    ''' (sougoRekiM: with the dispensings of the past year too); the hit window shows the hits, the
+    ''' guide says when there is none.
+    ''' </summary>
+    Private Sub sougoM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoM.Click, sougoRekiM.Click
+        Dim Sdrug_reki(-1, -1) As String
+        SougoCsvRead()
+        VDbasB.Bsougo_nasi = False
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        VDbasB.KinkiDrugCheckVD(con, Sdrug_reki, IniB.Ssougo_folder & "Generic_Name.csv", If(sender Is sougoRekiM, 3, 1))
+        mainB.CloseNewDrugCON(con)
+        If VDbasB.Bsougo_nasi Then guideL.Text = "相互作用はありません。"
+    End Sub
+
+    ''' <summary>
+    ''' Lists the interaction partners of the drug in the drug box: it becomes the slot's only
+    ''' drug, with no prescription, and DX_sougoF lists for it.
+    ''' </summary>
+    Private Sub sougoDrugM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoDrugM.Click
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        Dim cmd As New OleDb.OleDbCommand
+        cmd.Connection = con
+        cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE D_name=?"
+        cmd.Parameters.AddWithValue("@name", cons_drugCO0.Text)
+        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim Bfound As Boolean = rd.Read
+        If Bfound Then
+            InsuDataB.Idrug_array_suu(InsuDataB.IpresNo) = 0
+            InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, 0) = ""
+            For f As Integer = 1 To 4 : InsuDataB.Sdrug_pres_Data(InsuDataB.IpresNo, f, 0) = StrCheck(rd(f - 1)) : Next
+        End If
+        rd.Close()
+        mainB.CloseNewDrugCON(con)
+        SougoCsvRead()
+        If Bfound Then DX_sougoF.Show()
+    End Sub
+
+    ' The CSV source (IniB.IsougoKind = 1) reads its code list and texts before each use.
+    Private Sub SougoCsvRead()
+        If IniB.IsougoKind <> 1 Then Exit Sub
+        VDbasB.SougoGenericYJ_Read(IniB.Ssougo_folder & "Generic_Name.csv")
+        VDbasB.SougoHonbunRead(IniB.Ssougo_folder & "leveg-honbun.csv", 0)
+    End Sub
+
+    ''' <summary>Shows the current prescription's QR code (pictureF).</summary>
+    Private Sub qrM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles qrM.Click
+        pictureF.Show()
+    End Sub
+
+    Private Sub loginM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles loginM.Click
+        PassWordF.ShowDialog()
+    End Sub
+
+    Private Sub labelM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelM.Click
+        labelF.Show()
+    End Sub
+
+    Private Sub yakutaiM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles yakutaiM.Click
+        DX_yakutaiF.Show()
     End Sub
 
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
