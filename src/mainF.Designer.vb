@@ -21,6 +21,8 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsIniM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -37,6 +39,8 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsIniM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
@@ -51,9 +55,16 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.nsipsIniM, Me.nsipsM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'nsipsIniM, nsipsM (its items are made at load)
+        '
+        Me.nsipsIniM.Name = "nsipsIniM"
+        Me.nsipsIniM.Text = "NSIPS・資格確認設定"
+        Me.nsipsM.Name = "nsipsM"
+        Me.nsipsM.Text = "NSIPS送信"
         '
         'endM
         '

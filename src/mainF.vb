@@ -44,6 +44,40 @@ Public Class mainF
         MsgBox(sender.Text & "が終了しました。")
     End Sub
 
+    Private Sub nsipsIniM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles nsipsIniM.Click
+        nsips_iniF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' NSIPS送信: under each kind (Snsips_kubun A 全部送信, B 会計のみ, D 削除, U 更新) the nine timings
+    ''' of nsips_iniF. Choosing one sends the current prescription through NSIPS_Connect, as the full
+    ''' program does at that event; the guide shows what the field checks found.
+    ''' </summary>
+    Private Sub nsipsM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For Each Skind As String In {"A 全部送信", "B 会計のみ", "D 削除", "U 更新"}
+            Dim kindM As New ToolStripMenuItem(Skind)
+            nsipsM.DropDownItems.Add(kindM)
+            For Itiming As Integer = 1 To 9
+                kindM.DropDownItems.Add(Itiming & " " & Choose(Itiming, "入力終了(F5)", "印刷(F6)", "薬歴(F7)", "薬袋(F8)", "処理終了(F10)",
+                    "薬情(F3)", "手帳(F4)", "会計(F5)", "調剤データベースにアクセス時"), Nothing, AddressOf nsipsSend_Click).Tag = Itiming
+            Next
+        Next
+    End Sub
+
+    Private Sub nsipsSend_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Len(InsuDataB.Scons_pres_ID(InsuDataB.IpresNo)) = 0 Then guideL.Text = "患者を選んでください" : Exit Sub
+        Dim yrCON As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        Dim drCON As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        nsipsB.Serror = ""
+        nsipsB.Snsips_kubun = Strings.Left(sender.OwnerItem.Text, 1)
+        ' A delete sends SnsipsDelete: the records made with kind D while the prescription is there.
+        If nsipsB.Snsips_kubun = "D" Then InsuDataB.SnsipsDelete(InsuDataB.IpresNo) = nsipsB.NSIPS_MAKE(yrCON, drCON, InsuDataB.IpresNo, 0)
+        nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
+        mainB.CloseNewTyouzaiCON(yrCON)
+        mainB.CloseNewDrugCON(drCON)
+        guideL.Text = If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " "))
+    End Sub
+
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
         Me.Close()
     End Sub

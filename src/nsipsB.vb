@@ -448,7 +448,7 @@ ErrorHandle:
         Schk_txt = FU_Check_NsipsField(SnsipsHead(0), 1, 9, False, "ヘッダー部", "バージョン情報")
         Serror = Serror & Schk_txt
         Stemp = Stemp & SnsipsHead(0) & ","
-        SnsipsHead(1) = Format(Now, "yyyyMMddhhmmss")      '01目
+        SnsipsHead(1) = Format(Now, "yyyyMMddHHmmss")      '01目
 
         Schk_txt = FU_Check_NsipsField(SnsipsHead(1), 2, 14, False, "ヘッダー部", "送信日時")
         Serror = Serror & Schk_txt
