@@ -11,7 +11,67 @@ Public Class mainF
         Next
         IniB.INI_READ()
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
+        DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 1, "", 0)
+        DataHyouziB.SetDrugComboDaHy(cons_drugCO0, False, False, True, IniB.Bitti_combo, 1, False, False, False, "")
+        DataHyouziB.SetDrugSeibunComboDaHy(cons_drugCO2, IniB.Bitti_combo, 1, "")
+        DataHyouziB.SetDrugGeneralComboDaHy(cons_drugCO3, IniB.Bitti_combo, 1, "")
     End Sub
+
+    Private Sub drugImportM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugImportM.Click
+        DrugImportF.Show()
+    End Sub
+
+    Private Sub drugUpdateM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugUpdateM.Click
+        DrugUpdateF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Enter searches the patient box as the other patient boxes do: a date by birth date, a number
+    ''' by patient ID, kana by furigana, anything else by name. No hit says so in the box, one hit
+    ''' is chosen at once, several drop the list down to pick from.
+    ''' </summary>
+    Private Sub cons_custCO0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cons_custCO0.KeyPress
+        If e.KeyChar <> ChrW(13) Then Exit Sub
+        e.Handled = True
+        Dim Skey As String = ChrCndA(Trim(cons_custCO0.Text))
+        If IsDate(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 3, Skey, 0)
+        ElseIf IsNumeric(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 2, Skey, 0)
+        ElseIf Len(KanaChoice(Skey)) = Len(Skey) Then
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 4, ChrCndK(Skey), 0)
+        Else
+            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 5, Skey, 0)
+        End If
+        If cons_custCO0.Items.Count = 0 Then
+            cons_custCO0.Text = "該当者なし"
+        ElseIf cons_custCO0.Items.Count = 1 Then
+            cons_custCO0.SelectedIndex = 0
+            cons_custCO0_SelectionChangeCommitted(cons_custCO0, e)
+        Else
+            cons_custCO0.DroppedDown = True
+        End If
+    End Sub
+
+    Private Sub cons_custCO0_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cons_custCO0.SelectionChangeCommitted
+        If cons_custCO0.SelectedIndex < 0 Then Exit Sub
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        CUST_YOMIKOMI(con, CStr(cons_custCO0.Items(cons_custCO0.SelectedIndex)))
+        mainB.CloseNewTyouzaiCON(con)
+    End Sub
+
+    ''' <summary>
+    ''' Reads patient Sname with the insurance valid today into the current slot, loads their latest
+    ''' consultation into it and shows them. False when there is no such patient.
+    ''' </summary>
+    Public Function CUST_YOMIKOMI(ByRef con As OleDb.OleDbConnection, ByVal Sname As String) As Boolean
+        DBin_outB.ClearCustInOut(3)
+        If DBin_outB.DataCustInOut(con, "", Sname, Format(Now, "yyyy/MM/dd"), 2) = False Then Return False
+        InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
+        InsuDataB.ReadPresDataInDa(con, InsuDataB.IpresNo)
+        DataHyouziB.HyouziCustDaHy(con, InsuDataB.IpresNo)
+        Return True
+    End Function
 
     ''' <summary>Asks for a database file; "" when cancelled.</summary>
     Private Function DbFileChoice(ByVal Stitle As String, ByVal Bsave As Boolean) As String
@@ -76,6 +136,60 @@ Public Class mainF
         mainB.CloseNewTyouzaiCON(yrCON)
         mainB.CloseNewDrugCON(drCON)
         guideL.Text = If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " "))
+    End Sub
+
+    ''' <summary>
+    ''' Checks the current prescription and the patient's concomitant drugs for interactions
+    ''' (sougoRekiM: with the dispensings of the past year too); the hit window shows the hits, the
+    ''' guide says when there is none.
+    ''' </summary>
+    Private Sub sougoM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoM.Click, sougoRekiM.Click
+        Dim Sdrug_reki(-1, -1) As String
+        SougoCsvRead()
+        VDbasB.Bsougo_nasi = False
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        VDbasB.KinkiDrugCheckVD(con, Sdrug_reki, IniB.Ssougo_folder & "Generic_Name.csv", If(sender Is sougoRekiM, 3, 1))
+        mainB.CloseNewDrugCON(con)
+        If VDbasB.Bsougo_nasi Then guideL.Text = "相互作用はありません。"
+    End Sub
+
+    ''' <summary>
+    ''' Lists the interaction partners of the drug in the drug box: it becomes the slot's only
+    ''' drug, with no prescription, and DX_sougoF lists for it.
+    ''' </summary>
+    Private Sub sougoDrugM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoDrugM.Click
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        Dim cmd As New OleDb.OleDbCommand
+        cmd.Connection = con
+        cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE D_name=?"
+        cmd.Parameters.AddWithValue("@name", cons_drugCO0.Text)
+        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim Bfound As Boolean = rd.Read
+        If Bfound Then
+            InsuDataB.Idrug_array_suu(InsuDataB.IpresNo) = 0
+            InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, 0) = ""
+            For f As Integer = 1 To 4 : InsuDataB.Sdrug_pres_Data(InsuDataB.IpresNo, f, 0) = StrCheck(rd(f - 1)) : Next
+        End If
+        rd.Close()
+        mainB.CloseNewDrugCON(con)
+        SougoCsvRead()
+        If Bfound Then DX_sougoF.Show()
+    End Sub
+
+    ' The CSV source (IniB.IsougoKind = 1) reads its code list and texts before each use.
+    Private Sub SougoCsvRead()
+        If IniB.IsougoKind <> 1 Then Exit Sub
+        VDbasB.SougoGenericYJ_Read(IniB.Ssougo_folder & "Generic_Name.csv")
+        VDbasB.SougoHonbunRead(IniB.Ssougo_folder & "leveg-honbun.csv", 0)
+    End Sub
+
+    ''' <summary>Shows the current prescription's QR code (pictureF).</summary>
+    Private Sub qrM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles qrM.Click
+        pictureF.Show()
+    End Sub
+
+    Private Sub loginM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles loginM.Click
+        PassWordF.ShowDialog()
     End Sub
 
     Private Sub endM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles endM.Click
