@@ -135,7 +135,7 @@ Public Class mainF
         nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
         mainB.CloseNewTyouzaiCON(yrCON)
         mainB.CloseNewDrugCON(drCON)
-        guideL.Text = If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " "))
+        guideL.Text = If(Len(IniB.Sout_folderNSI) = 0, "NSIPSの出力先フォルダが設定されていません", If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " ")))
     End Sub
 
     ''' <summary>
