@@ -320,11 +320,11 @@ Public Class labelF
                     ' Boxes 0, 1, 7 and 8 sit in tackGB, and boxes 2 to 6 sit inside Picture2. The
                     ' lookups are by name within each container, so moving a box to another
                     ' container breaks them.
-                    If Val(tackGB.Controls("tack_setT" & i.ToString()).Text) > 0 Then
+                    If Val(tackGB.Controls("tack_setT" & i.ToString()).Text) <= 0 Then
                         Exit Sub
                     End If
                 Case 4, 5, 6
-                    If Val(Picture2.Controls("tack_setT" & i.ToString()).Text) > 0 Then
+                    If Val(Picture2.Controls("tack_setT" & i.ToString()).Text) <= 0 Then
                         Exit Sub
                     End If
                 Case 2, 3
@@ -451,6 +451,9 @@ Public Class labelF
         ' Each assignment raises tack_setT_TextChanged. Once all nine boxes hold valid values, the
         ' grid is rebuilt from a mix of new and old fields after each one. label_nameT is set
         ' first so that DataYomi reads the new name.
+        ' The last box is emptied first, so that DataYomi (which reads every box back into the
+        ' fields) runs only at its assignment, with the whole new record in the boxes.
+        tack_setT8.Text = ""
         tack_setT0.Text = SH_Lsuu_x
         tack_setT1.Text = SH_Lsuu_y
         tack_setT2.Text = SI_offset_x
@@ -575,7 +578,7 @@ Public Class labelF
             If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\Label\label\Form.dat") = True Then
                 My.Computer.FileSystem.DeleteFile(mainB.SinfoDir & "\Label\label\Form.dat")
             End If
-            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            My.Computer.FileSystem.WriteAllText(mainB.SinfoDir & "\Label\label\Form.dat", Sdata, False, New System.Text.UTF8Encoding(False))
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)

@@ -28,6 +28,8 @@ Partial Class mainF
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents labelM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "labelM", .Text = "ラベル印刷"}
+    Friend WithEvents yakutaiM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "yakutaiM", .Text = "薬袋参照"}
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents sougoM, sougoRekiM, sougoDrugM As System.Windows.Forms.ToolStripMenuItem
@@ -76,7 +78,7 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.nsipsIniM, Me.nsipsM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.nsipsIniM, Me.nsipsM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
         '
