@@ -22,6 +22,8 @@ Partial Class mainF
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents oqsJobM, oqsM, oqsCustM, oqsCustDataM, oqsKaoM, oqsResM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsIniM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
@@ -54,6 +56,8 @@ Partial Class mainF
         Me.oqsCustDataM = New System.Windows.Forms.ToolStripMenuItem
         Me.oqsKaoM = New System.Windows.Forms.ToolStripMenuItem
         Me.oqsResM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsIniM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsM = New System.Windows.Forms.ToolStripMenuItem
         Me.qrM = New System.Windows.Forms.ToolStripMenuItem
         Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
@@ -81,9 +85,16 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.oqsJobM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.nsipsIniM, Me.nsipsM, Me.oqsJobM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'nsipsIniM, nsipsM (its items are made at load)
+        '
+        Me.nsipsIniM.Name = "nsipsIniM"
+        Me.nsipsIniM.Text = "NSIPS・資格確認設定"
+        Me.nsipsM.Name = "nsipsM"
+        Me.nsipsM.Text = "NSIPS送信"
         '
         'sougoM, sougoRekiM, sougoDrugM
         '
