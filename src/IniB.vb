@@ -109,9 +109,9 @@ Module IniB
         IconHouNSI = 3
         IconFunNSI = 4
         ReDim ItimingNSI(9), ItaiNSI(9), IzyouNSI(9), ItetiNSI(9), IryouNSI(9), ItyouANSI(9), ItyouBNSI(9), ItyouCNSI(9), ImeiNSI(9), IyobiNSI(9)
-        Sout_folderOQS = mainB.SinfoDir & "\OQS\req"
-        Sin_folderOQS = mainB.SinfoDir & "\OQS\res"
-        Skao_folderOQS = mainB.SinfoDir & "\OQS\face"
+        Sout_folderOQS = IO.Path.Combine(mainB.SinfoDir, "OQS", "req")
+        Sin_folderOQS = IO.Path.Combine(mainB.SinfoDir, "OQS", "res")
+        Skao_folderOQS = IO.Path.Combine(mainB.SinfoDir, "OQS", "face")
         Iout_timingOQS = 0
         Iin_timingOQS = 0
         Ikao_timingOQS = 0

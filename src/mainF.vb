@@ -5,7 +5,7 @@
 Public Class mainF
     Private Sub mainF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mainB.sApplication = My.Application.Info.DirectoryPath
-        mainB.SinfoDir = mainB.sApplication & "\Data"
+        mainB.SinfoDir = IO.Path.Combine(mainB.sApplication, "Data")
         For Each Sdir As String In New String() {"TaData\Initial", "TaData\State", "TaData\Temporary", "Label\rtf", "Label\label", "Qualifications", "Prescription", "OQSbackup"}
             My.Computer.FileSystem.CreateDirectory(mainB.SinfoDir & "\" & Sdir)
         Next
