@@ -2180,7 +2180,7 @@ err0:
         SsetIgara = "2000000000"
         SsetIgarato = "00000000000000000000"
         If Len(oqsCustF.oqsT(24).Text) > 0 Then
-            SsetIgara = NumStrChangeL(SsetIgara, Right("00" & oqsCustF.oqsT(24).Text, 2), 2, 6)
+            SsetIgara = NumStrChangeL(SsetIgara, Right("00" & LeftStr(oqsCustF.oqsT(24).Text, "_"), 2), 2, 6)
         End If
         If Len(oqsCustF.oqsT(25).Text) > 0 Then
             SsetIgara = NumStrChangeL(SsetIgara, Right("00" & oqsCustF.oqsT(25).Text, 2), 2, 2)
