@@ -21,6 +21,9 @@ Partial Class mainF
     Friend WithEvents dbCopyM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbRekiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents dbYouhouCopyM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents oqsJobM, oqsM, oqsCustM, oqsCustDataM, oqsKaoM, oqsResM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsIniM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nsipsM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents qrM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents loginM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
@@ -48,6 +51,14 @@ Partial Class mainF
         Me.dbCopyM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbRekiM = New System.Windows.Forms.ToolStripMenuItem
         Me.dbYouhouCopyM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsJobM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsCustM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsCustDataM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsKaoM = New System.Windows.Forms.ToolStripMenuItem
+        Me.oqsResM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsIniM = New System.Windows.Forms.ToolStripMenuItem
+        Me.nsipsM = New System.Windows.Forms.ToolStripMenuItem
         Me.qrM = New System.Windows.Forms.ToolStripMenuItem
         Me.loginM = New System.Windows.Forms.ToolStripMenuItem
         Me.endM = New System.Windows.Forms.ToolStripMenuItem
@@ -77,9 +88,16 @@ Partial Class mainF
         '
         'jobM
         '
-        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.epsM, Me.QRcodeM, Me.endM})
+        Me.jobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sougoM, Me.sougoRekiM, Me.sougoDrugM, Me.qrM, Me.loginM, Me.drugImportM, Me.drugUpdateM, Me.labelM, Me.yakutaiM, Me.nsipsIniM, Me.nsipsM, Me.oqsJobM, Me.epsM, Me.QRcodeM, Me.endM})
         Me.jobM.Name = "jobM"
         Me.jobM.Text = "業務"
+        '
+        'nsipsIniM, nsipsM (its items are made at load)
+        '
+        Me.nsipsIniM.Name = "nsipsIniM"
+        Me.nsipsIniM.Text = "NSIPS・資格確認設定"
+        Me.nsipsM.Name = "nsipsM"
+        Me.nsipsM.Text = "NSIPS送信"
         '
         'sougoM, sougoRekiM, sougoDrugM
         '
@@ -109,6 +127,22 @@ Partial Class mainF
         '
         Me.loginM.Name = "loginM"
         Me.loginM.Text = "記録者ログイン"
+        '
+        'oqsJobM
+        '
+        Me.oqsJobM.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.oqsM, Me.oqsCustM, Me.oqsCustDataM, Me.oqsKaoM, Me.oqsResM})
+        Me.oqsJobM.Name = "oqsJobM"
+        Me.oqsJobM.Text = "オンライン資格確認"
+        Me.oqsM.Name = "oqsM"
+        Me.oqsM.Text = "資格確認・照会番号・一括照会・薬剤情報・特定健診"
+        Me.oqsCustM.Name = "oqsCustM"
+        Me.oqsCustM.Text = "現在の患者の資格確認（更新）"
+        Me.oqsCustDataM.Name = "oqsCustDataM"
+        Me.oqsCustDataM.Text = "現在の患者の資格確認（患者データへ）"
+        Me.oqsKaoM.Name = "oqsKaoM"
+        Me.oqsKaoM.Text = "顔認証の結果を取り込む"
+        Me.oqsResM.Name = "oqsResM"
+        Me.oqsResM.Text = "資格確認の結果を取り込む"
         '
         'epsM, QRcodeM
         '

@@ -5,12 +5,14 @@
 Public Class mainF
     Private Sub mainF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mainB.sApplication = My.Application.Info.DirectoryPath
-        mainB.SinfoDir = mainB.sApplication & "\Data"
+        mainB.SinfoDir = IO.Path.Combine(mainB.sApplication, "Data")
         For Each Sdir As String In New String() {"TaData\Initial", "TaData\State", "TaData\Temporary", "Label\rtf", "Label\label", "Qualifications", "Prescription", "OQSbackup"}
             My.Computer.FileSystem.CreateDirectory(mainB.SinfoDir & "\" & Sdir)
         Next
         IniB.INI_READ()
         mainB.NoPrivate = Not PrivateB7.BoolKaidokuCodePriv()
+        oqsB.ReadOqsCode()
+        oqsB.ReadEpsCode()
         DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 1, "", 0)
         DataHyouziB.SetDrugComboDaHy(cons_drugCO0, False, False, True, IniB.Bitti_combo, 1, False, False, False, "")
         DataHyouziB.SetDrugSeibunComboDaHy(cons_drugCO2, IniB.Bitti_combo, 1, "")
@@ -102,6 +104,78 @@ Public Class mainF
         If sender Is dbRekiM Then mainB.CopyDbYakureki(Sold, Snew)
         If sender Is dbYouhouCopyM Then mainB.CopyDbYouhou(Sold, Snew)
         MsgBox(sender.Text & "が終了しました。")
+    End Sub
+
+    Private Sub nsipsIniM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles nsipsIniM.Click
+        nsips_iniF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' NSIPS送信: under each kind (Snsips_kubun A 全部送信, B 会計のみ, D 削除, U 更新) the nine timings
+    ''' of nsips_iniF. Choosing one sends the current prescription through NSIPS_Connect, as the full
+    ''' program does at that event; the guide shows what the field checks found.
+    ''' </summary>
+    Private Sub nsipsM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For Each Skind As String In {"A 全部送信", "B 会計のみ", "D 削除", "U 更新"}
+            Dim kindM As New ToolStripMenuItem(Skind)
+            nsipsM.DropDownItems.Add(kindM)
+            For Itiming As Integer = 1 To 9
+                kindM.DropDownItems.Add(Itiming & " " & Choose(Itiming, "入力終了(F5)", "印刷(F6)", "薬歴(F7)", "薬袋(F8)", "処理終了(F10)",
+                    "薬情(F3)", "手帳(F4)", "会計(F5)", "調剤データベースにアクセス時"), Nothing, AddressOf nsipsSend_Click).Tag = Itiming
+            Next
+        Next
+    End Sub
+
+    Private Sub nsipsSend_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Len(InsuDataB.Scons_pres_ID(InsuDataB.IpresNo)) = 0 Then guideL.Text = "患者を選んでください" : Exit Sub
+        Dim yrCON As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        Dim drCON As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
+        nsipsB.Serror = ""
+        nsipsB.Snsips_kubun = Strings.Left(sender.OwnerItem.Text, 1)
+        ' A delete sends SnsipsDelete: the records made with kind D while the prescription is there.
+        If nsipsB.Snsips_kubun = "D" Then InsuDataB.SnsipsDelete(InsuDataB.IpresNo) = nsipsB.NSIPS_MAKE(yrCON, drCON, InsuDataB.IpresNo, 0)
+        nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
+        mainB.CloseNewTyouzaiCON(yrCON)
+        mainB.CloseNewDrugCON(drCON)
+        guideL.Text = If(Len(IniB.Sout_folderNSI) = 0, "NSIPSの出力先フォルダが設定されていません", If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " ")))
+    End Sub
+
+    ''' <summary>
+    ''' The online qualification screen (oqsF); each patient chosen there joins its batch list.
+    ''' </summary>
+    Private Sub oqsM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsM.Click
+        mainB.Bqualification_flug = True
+        oqsF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The current patient's qualification: oqsCustF writes the request and reads the reply when it
+    ''' comes; IoqsCall 2 updates the patient there, 1 fills the patient form from the reply.
+    ''' </summary>
+    Private Sub oqsCustM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsCustM.Click, oqsCustDataM.Click
+        Dim F As oqsCustF = oqsCustF
+        oqsB.IoqsCall = If(sender Is oqsCustDataM, 1, 2)
+        AddHandler F.FormClosing, AddressOf oqsCustF_FormClosing
+        F.ShowDialog()
+        RemoveHandler F.FormClosing, AddressOf oqsCustF_FormClosing
+    End Sub
+
+    ' IoqsCall 1: as oqsCustF closes, before it lets the reply go, the reply fills CustDataF.
+    Private Sub oqsCustF_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        If oqsB.IoqsCall <> 1 OrElse oqsB.SlevelData Is Nothing OrElse oqsB.SlevelData.GetUpperBound(0) < 20 Then Exit Sub
+        oqsB.Cust_SyoriOQS()
+        CustDataF.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Takes in the newest qualification reply of the face-recognition terminal's folder (oqsKaoM)
+    ''' or of the in folder (oqsResM) and matches its patient to the database (OQSCustSyori).
+    ''' </summary>
+    Private Sub oqsTakeM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles oqsKaoM.Click, oqsResM.Click
+        If Not oqsB.ReadResOQS(IO.Directory.GetFiles(If(sender Is oqsKaoM, IniB.Skao_folderOQS, IniB.Sin_folderOQS), "OQSsiquc01res_*.xml").Max()) Then Exit Sub
+        Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        oqsB.OQSCustSyori(con, 0)
+        mainB.CloseNewTyouzaiCON(con)
     End Sub
 
     ''' <summary>
