@@ -160,7 +160,7 @@ Module InsuDataB
             rd.Close()
         Next
         ' 医保 (3 for 後期高齢) when the insurance pays, 公費のみ otherwise; then the number of payers.
-        Icust_hoken(Ino, 0) = If(Bpres_futan(Ino, 0), If(Left(Sinsu_pres_no(Ino), 2) = "39" And Len(Sinsu_pres_no(Ino)) = 8, 3, 1), 2)
+        Icust_hoken(Ino, 0) = If(Bpres_futan(Ino, 0), If(InsuB.AcquHokenInsu(Sinsu_pres_no(Ino)) = 5, 3, 1), 2)
         Icust_hoken(Ino, 1) += If(Bpres_futan(Ino, 0), 1, 0)
 
         cmd.Parameters.Clear()
@@ -218,22 +218,31 @@ Module InsuDataB
 
         Dim dr_con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
         If dr_con IsNot Nothing Then
-            cmd = New OleDb.OleDbCommand
-            cmd.Connection = dr_con
-            cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE D_ID=?"
             For i = 0 To Idrug_array_suu(Ino)
-                cmd.Parameters.Clear()
-                cmd.Parameters.AddWithValue("@D_ID", Spres_drug(Ino, 1, i))
-                rd = cmd.ExecuteReader
-                If rd.Read Then
-                    For f = 1 To 4 : Sdrug_pres_Data(Ino, f, i) = StrCheck(rd(f - 1)) : Next
-                End If
-                rd.Close()
+                DrugDataInDa(dr_con, Ino, i, "D_ID", Spres_drug(Ino, 1, i))
             Next
-            cmd.Dispose()
             mainB.CloseNewDrugCON(dr_con)
         End If
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Fills Sdrug_pres_Data(Ino, 1-4, Idrug) (D_name, D_kizyunCode, D_tani, D_picture) from the
+    ''' DrugDatas row whose Scolumn is Svalue; False when there is none.
+    ''' </summary>
+    Public Function DrugDataInDa(ByVal dr_con As OleDb.OleDbConnection, ByVal Ino As Integer, ByVal Idrug As Integer, ByVal Scolumn As String, ByVal Svalue As String) As Boolean
+        Dim cmd As New OleDb.OleDbCommand
+        cmd.Connection = dr_con
+        cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE " & Scolumn & "=?"
+        cmd.Parameters.AddWithValue("@value", Svalue)
+        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim Bfound As Boolean = rd.Read
+        If Bfound Then
+            For f As Integer = 1 To 4 : Sdrug_pres_Data(Ino, f, Idrug) = StrCheck(rd(f - 1)) : Next
+        End If
+        rd.Close()
+        cmd.Dispose()
+        Return Bfound
     End Function
 
     ''' <summary>

@@ -191,4 +191,15 @@ Module Usefle
     Public Function ChrAngou(ByVal Sdata As String, ByVal Bflug As Boolean, ByVal Skey As String) As String
         Return ""
     End Function
+    ' The two members of PassWordF.TatoOk's activation-password check (which nothing calls). The check
+    ' stays in force: they decode nothing and make no password, so no input matches.
+    ' The activation file's cipher (TatoOk: mode 4 on ttkeep.dat): decodes nothing, returns "".
+    Public Function ShareFile(ByVal Sdata As String, ByVal Skey As String, ByVal Iflug As Integer) As String
+        Return ""
+    End Function
+    ' The 8-character activation password: makes none. It returns a lone space, which TatoOk's
+    ' Trim(tato_passT.Text) can never equal, so no typed text matches, the empty one included.
+    Public Function MAKE_8_PASS(ByVal Sdata As String) As String
+        Return " "
+    End Function
 End Module

@@ -29,8 +29,7 @@ Partial Class mainF
     Friend WithEvents endM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugImportM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents drugUpdateM As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents labelM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "labelM", .Text = "ラベル印刷"}
-    Friend WithEvents yakutaiM As New System.Windows.Forms.ToolStripMenuItem With {.Name = "yakutaiM", .Text = "薬袋参照"}
+    Friend WithEvents labelM, yakutaiM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents epsM, QRcodeM As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents guideSS As System.Windows.Forms.StatusStrip
     Friend WithEvents guideL As System.Windows.Forms.ToolStripStatusLabel
@@ -66,6 +65,8 @@ Partial Class mainF
         Me.drugUpdateM = New System.Windows.Forms.ToolStripMenuItem
         Me.epsM = New System.Windows.Forms.ToolStripMenuItem
         Me.QRcodeM = New System.Windows.Forms.ToolStripMenuItem
+        Me.labelM = New System.Windows.Forms.ToolStripMenuItem
+        Me.yakutaiM = New System.Windows.Forms.ToolStripMenuItem
         Me.guideSS = New System.Windows.Forms.StatusStrip
         Me.guideL = New System.Windows.Forms.ToolStripStatusLabel
         Me.sougoM = New System.Windows.Forms.ToolStripMenuItem
@@ -150,6 +151,13 @@ Partial Class mainF
         Me.epsM.Text = "電子処方箋"
         Me.QRcodeM.Name = "QRcodeM"
         Me.QRcodeM.Text = "処方箋QRコード入力"
+        '
+        'labelM, yakutaiM
+        '
+        Me.labelM.Name = "labelM"
+        Me.labelM.Text = "ラベル印刷"
+        Me.yakutaiM.Name = "yakutaiM"
+        Me.yakutaiM.Text = "薬袋参照"
         '
         'endM
         '

@@ -17,6 +17,7 @@ Public Class mainF
         DataHyouziB.SetDrugComboDaHy(cons_drugCO0, False, False, True, IniB.Bitti_combo, 1, False, False, False, "")
         DataHyouziB.SetDrugSeibunComboDaHy(cons_drugCO2, IniB.Bitti_combo, 1, "")
         DataHyouziB.SetDrugGeneralComboDaHy(cons_drugCO3, IniB.Bitti_combo, 1, "")
+        NsipsMenuMake()
     End Sub
 
     Private Sub drugImportM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drugImportM.Click
@@ -36,15 +37,9 @@ Public Class mainF
         If e.KeyChar <> ChrW(13) Then Exit Sub
         e.Handled = True
         Dim Skey As String = ChrCndA(Trim(cons_custCO0.Text))
-        If IsDate(Skey) Then
-            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 3, Skey, 0)
-        ElseIf IsNumeric(Skey) Then
-            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 2, Skey, 0)
-        ElseIf Len(KanaChoice(Skey)) = Len(Skey) Then
-            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 4, ChrCndK(Skey), 0)
-        Else
-            DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, 5, Skey, 0)
-        End If
+        Dim Imode As Integer = If(IsDate(Skey), 3, If(IsNumeric(Skey), 2, If(Len(KanaChoice(Skey)) = Len(Skey), 4, 5)))
+        If Imode = 4 Then Skey = ChrCndK(Skey)
+        DataHyouziB.SetCustComboDaHy(cons_custCO0, False, False, IniB.Bitti_combo, Imode, Skey, 0)
         If cons_custCO0.Items.Count = 0 Then
             cons_custCO0.Text = "該当者なし"
         ElseIf cons_custCO0.Items.Count = 1 Then
@@ -115,7 +110,7 @@ Public Class mainF
     ''' of nsips_iniF. Choosing one sends the current prescription through NSIPS_Connect, as the full
     ''' program does at that event; the guide shows what the field checks found.
     ''' </summary>
-    Private Sub nsipsM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub NsipsMenuMake()
         For Each Skind As String In {"A 全部送信", "B 会計のみ", "D 削除", "U 更新"}
             Dim kindM As New ToolStripMenuItem(Skind)
             nsipsM.DropDownItems.Add(kindM)
@@ -199,18 +194,11 @@ Public Class mainF
     ''' </summary>
     Private Sub sougoDrugM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles sougoDrugM.Click
         Dim con As OleDb.OleDbConnection = mainB.OpenNewDrugCON()
-        Dim cmd As New OleDb.OleDbCommand
-        cmd.Connection = con
-        cmd.CommandText = "SELECT D_name, D_kizyunCode, D_tani, D_picture FROM DrugDatas WHERE D_name=?"
-        cmd.Parameters.AddWithValue("@name", cons_drugCO0.Text)
-        Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader
-        Dim Bfound As Boolean = rd.Read
+        Dim Bfound As Boolean = InsuDataB.DrugDataInDa(con, InsuDataB.IpresNo, 0, "D_name", cons_drugCO0.Text)
         If Bfound Then
             InsuDataB.Idrug_array_suu(InsuDataB.IpresNo) = 0
             InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, 0) = ""
-            For f As Integer = 1 To 4 : InsuDataB.Sdrug_pres_Data(InsuDataB.IpresNo, f, 0) = StrCheck(rd(f - 1)) : Next
         End If
-        rd.Close()
         mainB.CloseNewDrugCON(con)
         SougoCsvRead()
         If Bfound Then DX_sougoF.Show()

@@ -143,10 +143,6 @@ Namespace Global.System.Data.OleDb
                 Return Rdr.GetValue(i)
             End Get
         End Property
-
-        Public Function GetString(ByVal i As Integer) As String
-            Return Rdr.GetString(i)
-        End Function
     End Class
 
 End Namespace
