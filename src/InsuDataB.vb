@@ -19,7 +19,8 @@
 '''  (LO_kigou, LO_No, LO_bangou, LO_wari, LO_gendo, LO_mozi). Icust_hoken(s, 0) 1 医保, 2 公費のみ,
 '''  3 後期高齢 (insurer 39 and 8 digits); (s, 1) the number of payers.
 ''' Scust_pres_* / Sinsu_pres_* / Iinsu_pres_futan: DBin_outB's ScustS_* / SinsuS_* / IinsuS_futan.
-''' Sgen_pres_* (genmens), Snsips_file and SnsipsDelete are kept here for their users, not loaded.
+''' Sgen_pres_* (genmens) is kept here for its users, not loaded; Snsips_file and SnsipsDelete, which
+''' nsipsB sets for the slot's prescription, are emptied with it.
 ''' </summary>
 Module InsuDataB
     Public IpresNo As Integer
@@ -109,6 +110,7 @@ Module InsuDataB
         Slo_pres_kigou(Ino) = "" : Slo_pres_No(Ino) = "" : Slo_pres_zyukyu(Ino) = "" : Slo_pres_mozi(Ino) = "" : Ilo_pres_futan(Ino) = 0 : Llo_pres_zyougen(Ino) = 0
         Scons_pres_ID(Ino) = "" : Scons_pres_date(Ino) = "" : Spres_data(Ino) = "" : Spres_bas_add(Ino) = "" : Spres_co_add(Ino) = ""
         Shosp_pres_tel(Ino) = "" : Shosp_pres_ten(Ino) = "" : Ipres_kubun(Ino) = 0 : Ipres_kihon(Ino) = 0
+        Snsips_file(Ino) = "" : SnsipsDelete(Ino) = ""
         Ldhd_pres_ID(Ino) = 0 : Lpres_except(Ino) = 0 : Lpres_futankin(Ino, 0) = 0 : Icust_hoken(Ino, 0) = 0 : Icust_hoken(Ino, 1) = 0
         Izai_array_suu(Ino) = -1 : Idrug_array_suu(Ino) = -1
 

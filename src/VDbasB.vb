@@ -356,7 +356,7 @@ ErrorHandle:
                 Next
             Case 3
                 For Sgene_count = 0 To InsuDataB.Idrug_array_suu(InsuDataB.IpresNo)
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False), 0, 1) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 2, False), ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 2, False)
@@ -372,7 +372,7 @@ ErrorHandle:
                 Next
                 Srezekoline = InsuDataB.Scust_pres_heiyou(InsuDataB.IpresNo)
                 Do While Srezekoline <> ""
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False), 0, 1) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False), ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False)
@@ -409,7 +409,7 @@ ErrorHandle:
                                 Exit Do
                             End If
                         End If
-                        If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False), 0, 2) = False Then
+                        If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 2, False), ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)), 0, 2) = False Then
                             ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                             If Len(ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)) <> 12 Then
                                 Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 2, False)
@@ -603,9 +603,8 @@ ErrorHandle:
         retc = 0
         k = 0
         i = 0
-        ' Skizoku_gene follows the order of Ssougo_YJ, not the order of Sdrug, and the single-pass
-        ' scan below depends on that order. Ssougo_YJ must already be loaded by
-        ' SougoGenericYJ_Read.
+        ' Skizoku_gene follows the order of Ssougo_YJ, not the order of Sdrug. Ssougo_YJ must
+        ' already be loaded by SougoGenericYJ_Read.
         For igrp As Integer = 0 To UBound(Ssougo_YJ)
             For k = 0 To UBound(Sdrug, 2)
                 If Ssougo_YJ(igrp) = Left(Sdrug(0, k), 9) Then
@@ -630,36 +629,26 @@ ErrorHandle:
         '相互作用禁忌CSVファイル読み込み
         Do Until parser2.EndOfData = True 'データの終わりまで繰り返す。
             Sreadline = parser2.ReadFields() '現在の行をStringの配列として読み込む
-            ' Only the current Skizoku_gene entry is compared, so a line whose code belongs to a
-            ' later entry is passed over until the pointer reaches that entry.
-            If Sreadline(2) = Skizoku_gene(0, KDrec_suu) Then
-                For k = 0 To UBound(Sdrug, 2)
-                    If Sreadline(6) = Left(Sdrug(0, k), 9) Then
-                        ReDim Preserve Skinki_gene_drug(7, i)
-                        Skinki_gene_drug(0, i) = Sreadline(2)
-                        Skinki_gene_drug(1, i) = Skizoku_gene(1, KDrec_suu)
-                        Skinki_gene_drug(2, i) = Sreadline(6)
-                        Skinki_gene_drug(3, i) = Sdrug(1, k)
-                        Skinki_gene_drug(4, i) = Sreadline(0)
-                        Skinki_gene_drug(5, i) = Sreadline(3)
-                        Skinki_gene_drug(6, i) = Sreadline(4)
-                        Skinki_gene_drug(7, i) = Sreadline(7)
-                        i += 1
-                        Ssave_kinki_yj = Sreadline(2)
-                    End If
-                Next
-            End If
-            ' The CSV must be grouped by column 2 in the same order as Skizoku_gene. The pointer
-            ' moves to the next entry only after the current entry has produced at least one new
-            ' hit and a line with a different column-2 code has been read. The scan is a single
-            ' pass and never rewinds.
-            If rep_i <> i AndAlso Ssave_kinki_yj <> Sreadline(2) Then
-                KDrec_suu += 1
-                Ssave_kinki_yj = Sreadline(2)
-                rep_i = i
-            End If
-            ' Stop once every entry has been passed; the rest of the file is not read.
-            If KDrec_suu > UBound(Skizoku_gene, 2) Then Exit Do
+            ' Every line is compared with every Skizoku_gene entry, whatever the file's order.
+            For KDrec_suu = 0 To UBound(Skizoku_gene, 2)
+                If Sreadline(2) = Skizoku_gene(0, KDrec_suu) Then
+                    For k = 0 To UBound(Sdrug, 2)
+                        If Sreadline(6) = Left(Sdrug(0, k), 9) Then
+                            ReDim Preserve Skinki_gene_drug(7, i)
+                            Skinki_gene_drug(0, i) = Sreadline(2)
+                            Skinki_gene_drug(1, i) = Skizoku_gene(1, KDrec_suu)
+                            Skinki_gene_drug(2, i) = Sreadline(6)
+                            Skinki_gene_drug(3, i) = Sdrug(1, k)
+                            Skinki_gene_drug(4, i) = Sreadline(0)
+                            Skinki_gene_drug(5, i) = Sreadline(3)
+                            Skinki_gene_drug(6, i) = Sreadline(4)
+                            Skinki_gene_drug(7, i) = Sreadline(7)
+                            i += 1
+                            Ssave_kinki_yj = Sreadline(2)
+                        End If
+                    Next
+                End If
+            Next
         Loop
         parser2.Close()
     End Sub

@@ -301,6 +301,10 @@ Partial Public Class epsF
 
     End Sub
 
+    Private Sub closeB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles closeB.Click
+        Close()
+    End Sub
+
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The result goes to the console only and is not shown on the form.
         If epsB.VerifyDigitalSignature(msgRT.Text, sigRT.Text, pubRT.Text) Then

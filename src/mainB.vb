@@ -771,7 +771,7 @@ Partial Module mainB
                 StrCheck(objR1.Item("HO_telID")) & "','" &
                 StrCheck(objR1.Item("CO_consdate")) & "'," &
                 ValCheck(objR1.Item("CO_kubun")) & "," &
-                ValCheck(objR1.Item("CO_insu")) & "," &
+                insu_old(ValCheck(objR1.Item("CO_insu"))) & "," &
                 ValCheck(objR1.Item("CO_lo_pub")) & "," &
                 ValCheck(objR1.Item("CO_wari")) & ",'" &
                 StrCheck(objR1.Item("CO_bas_kubun")) & "','" &

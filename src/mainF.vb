@@ -108,7 +108,8 @@ Public Class mainF
     ''' <summary>
     ''' NSIPS送信: under each kind (Snsips_kubun A 全部送信, B 会計のみ, D 削除, U 更新) the nine timings
     ''' of nsips_iniF. Choosing one sends the current prescription through NSIPS_Connect, as the full
-    ''' program does at that event; the guide shows what the field checks found.
+    ''' program does at that event; the guide shows what the field checks found, or that no slot
+    ''' sends at that timing.
     ''' </summary>
     Private Sub NsipsMenuMake()
         For Each Skind As String In {"A 全部送信", "B 会計のみ", "D 削除", "U 更新"}
@@ -132,7 +133,8 @@ Public Class mainF
         nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
         mainB.CloseNewTyouzaiCON(yrCON)
         mainB.CloseNewDrugCON(drCON)
-        guideL.Text = If(Len(IniB.Sout_folderNSI) = 0, "NSIPSの出力先フォルダが設定されていません", If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " ")))
+        guideL.Text = If(Len(IniB.Sout_folderNSI) = 0, "NSIPSの出力先フォルダが設定されていません", If(Array.IndexOf(IniB.ItimingNSI, CInt(sender.Tag)) < 0, "このタイミングで送信するNSIPSの出力先はありません",
+            If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " "))))
     End Sub
 
     ''' <summary>

@@ -1358,7 +1358,7 @@ ErrorHandle:
         ' Drugs whose field 5 is two characters starting with 0, 2 or 3 are never marked. For
         ' every other drug the count includes the drug itself, so "1" means at least one other
         ' drug in the whole prescription, not only in this RP, has the same numeric field 5.
-        If Len(InsuDataB.Spres_drug(Ino, 5, Idrug_2)) = 2 And (InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "0" Or InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "2" Or InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "3") Then
+        If Len(InsuDataB.Spres_drug(Ino, 5, Idrug_2)) = 2 AndAlso (InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "0" Or InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "2" Or InsuDataB.Spres_drug(Ino, 5, Idrug_2).Substring(0, 1) = "3") Then
         Else
             '医薬品の時の混合指定
             i_drug = 0

@@ -70,8 +70,9 @@ Public Class DatabaseTests
         Sql.Exec(Snew, "INSERT INTO insurances (IN_ID,IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_syokumu) VALUES (1,'01010016','Z','9',30,'')")
         Dialogs.Answer("No")
         Assert.True(mainB.CopyDbMain(Sold, Snew))
-        ' Insurance 7 and 9 arrive as new IDs after the one already there; patients point at them.
+        ' Insurance 7 and 9 arrive as new IDs after the one already there; patients and consultations point at them.
         Assert.Equal({"0311112222|06130011", "0322223333|39130011"}, Sql.Rows(Snew, "SELECT IC_custTelID, IN_insurance FROM insu_custs, insurances WHERE insu_custs.IN_ID = insurances.IN_ID ORDER BY IC_custTelID"))
+        Assert.Equal({"CO1|06130011", "CO2|39130011"}, Sql.Rows(Snew, "SELECT CO_ID, IN_insurance FROM considerations, insurances WHERE CO_insu = IN_ID ORDER BY CO_ID"))
         Assert.Equal({"1"}, Sql.Rows(Snew, "SELECT COUNT(*) FROM insu_custs, publics WHERE PU_1ID = PU_ID AND PU_bangou = '1234567'"))
         Assert.Equal({"2"}, Sql.Rows(Snew, "SELECT COUNT(*) FROM cons_regis, DHDs WHERE CR_dhdID = DHD_ID AND DO_kID = 'D001'"))
         Assert.Equal({"610000001", "610000002"}, Sql.Rows(Snew, "SELECT D_ID FROM drug_regis ORDER BY D_ID"))
@@ -87,7 +88,7 @@ Public Class DatabaseTests
         Dialogs.Answer("Yes", "2024/01/01")
         Assert.True(mainB.CopyDbMain(Sold, Snew))
         Assert.Contains("yyyy/MM/dd", Dialogs.Shown(1))
-        Assert.Equal({"2024/06/01"}, Sql.Rows(Snew, "SELECT CO_consdate FROM considerations"))
+        Assert.Equal({"2024/06/01|39130011"}, Sql.Rows(Snew, "SELECT CO_consdate, IN_insurance FROM considerations, insurances WHERE CO_insu = IN_ID"))
         Assert.Equal({"610000002"}, Sql.Rows(Snew, "SELECT D_ID FROM drug_regis"))
     End Sub
 

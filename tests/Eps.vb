@@ -115,6 +115,12 @@ Public Class EpsTests
         Assert.Contains("ムコスタ錠100mg", Sdoc)
         ' The start filled the EPS code tables too.
         Assert.Equal("口頭等による同意あり", oqsB.ConvBusinessCodeEPS("口頭同意区分", "1", True))
+        ' 終了 closes the screen; the menu opens it anew.
+        F.closeB.PerformClick()
+        Assert.True(F.IsDisposed)
+        frm.epsM.PerformClick()
+        Application.DoEvents()
+        Assert.True(epsF.FormInstance IsNot F AndAlso epsF.FormInstance.Visible)
     End Sub
 
     ' Job 2: each plain kind's reply shows its items in the grid, a repeated group one column each.

@@ -2,8 +2,9 @@
 ' from mainF's menu through VDbasB and DX_sougoF, on TestDb's patients plus an interaction database
 ' (sougoDB.mdb by MAKE_SOUGODATA) and the CSV files made from the same rows:
 '  ロキソプロフェン (1149019F1) × エノキサシン (6241006F1) 併用禁忌 (1); × ジクロフェナク
-'  (ボルタレン, 2649735N1), ワルファリン (3332001F1), ロサルタン (2149039F1) 併用注意 (3); every other
-'  pair (アムロジピン, ムコスタ) has none. 山田花子 (0901): today's prescription アムロジピン,
+'  (ボルタレン, 2649735N1), ワルファリン (3332001F1), ロサルタン (2149039F1) 併用注意 (3); ムコスタ
+'  (2329021F1) × ロサルタン 併用注意; every other pair has none; the CSV lines in code order.
+'  山田花子 (0901): today's prescription アムロジピン,
 '  ロキソプロフェン, ムコスタ, ボルタレン; concomitant エノキサシン; dispensed ワーファリン 30 days
 '  ago and ニューロタン 400 days ago. 山田太郎 (0902): ロキソプロフェン alone.
 Public Class InteractionTests
@@ -20,7 +21,8 @@ Public Class InteractionTests
         New String() {"00000103", "3", "1", "2649735N1", "1149019F1", "ロキソプロフェン", "消化管障害が増強するおそれがある。", "ともにプロスタグランジン合成を阻害する。", "ロキソプロフェン"},
         New String() {"00000104", "3", "1", "3332001F1", "1149019F1", "ロキソプロフェン", "抗凝血作用が増強するおそれがある。", "血小板凝集抑制作用による。", "ロキソプロフェン"},
         New String() {"00000105", "3", "1", "2149039F1", "1149019F1", "ロキソプロフェン", "降圧作用が減弱するおそれがある。", "腎のプロスタグランジン合成阻害による。", "ロキソプロフェン"},
-        New String() {"00000102", "1", "1", "6241006F1", "1149019F1", "ロキソプロフェン", "痙攣を起こすおそれがある。", "GABA受容体阻害作用が増強される。", "ロキソプロフェン"}}
+        New String() {"00000102", "1", "1", "6241006F1", "1149019F1", "ロキソプロフェン", "痙攣を起こすおそれがある。", "GABA受容体阻害作用が増強される。", "ロキソプロフェン"},
+        New String() {"00000106", "3", "1", "2329021F1", "2149039F1", "ロサルタン", "降圧作用が減弱するおそれがある。", "機序不明。", "ロサルタン"}}
 
     Public Sub New()
         TestDb.Make()
@@ -55,7 +57,7 @@ Public Class InteractionTests
         ' Generic_Name.csv: kanri (8), record number (9), code (9) at character 19, keisai, kisai,
         ' partner's general name, partner's code, tenkai. leveg-honbun.csv: kanri, keisai, kisai, texts.
         Dim Sjis As Text.Encoding = Text.Encoding.GetEncoding("shift_jis")
-        File.WriteAllLines(Path.Combine(TestDb.Sdir, "Generic_Name.csv"), Srows.Select(Function(r, i) String.Join(",", r(0), Format(i + 1, "000000000"), r(3), r(1), r(2), r(5), r(4), "0")), Sjis)
+        File.WriteAllLines(Path.Combine(TestDb.Sdir, "Generic_Name.csv"), Srows.OrderBy(Function(r) r(3)).Select(Function(r, i) String.Join(",", r(0), Format(i + 1, "000000000"), r(3), r(1), r(2), r(5), r(4), "0")), Sjis)
         File.WriteAllLines(Path.Combine(TestDb.Sdir, "leveg-honbun.csv"), Srows.Select(Function(r) String.Join(",", r(0), r(1), r(2), """" & r(6) & """", """" & r(7) & """", """" & r(8) & """")), Sjis)
     End Sub
 
@@ -81,13 +83,16 @@ Public Class InteractionTests
     End Function
 
     ' Job 1, from sougoDB and from the CSV files: one coloured row per hit with its texts; a
-    ' prescription with none says so.
+    ' prescription with none says so. The CSV files give each line that names a prescribed drug
+    ' in column 2, past a prescribed drug whose lines have none (ムコスタ), so both directions.
     <Theory, InlineData(0), InlineData(1)>
     Public Sub CheckShowsEachHitOfThePrescriptionOrSaysThereIsNone(ByVal Ikind As Integer)
         IniB.IsougoKind = Ikind
         Choose("山田花子")
         frm.sougoM.PerformClick()
-        Assert.Equal({"ロキソプロフェン錠60mg × エノキサシン錠200 1", "ロキソプロフェン錠60mg × ボルタレンゲル1% 3"}, Hits())
+        Dim Sexpect As New List(Of String) From {"ロキソプロフェン錠60mg × エノキサシン錠200 1", "ロキソプロフェン錠60mg × ボルタレンゲル1% 3"}
+        If Ikind = 1 Then Sexpect.AddRange({"ボルタレンゲル1% × ロキソプロフェン錠60mg 3", "エノキサシン錠200 × ロキソプロフェン錠60mg 1"})
+        Assert.Equal(Sexpect, Hits())
         Assert.True(Application.OpenForms.OfType(Of DX_sougoF)().Single().sougoBunPA.Controls.Contains(VDbasB.hitT_ctr(1)))
         Assert.Equal({"消化管障害が増強するおそれがある。", "ともにプロスタグランジン合成を阻害する。", "ジクロフェナク"},
                      {VDbasB.syouzyouT_ctr(1).Text, VDbasB.sayouT_ctr(1).Text, VDbasB.yakuT_ctr(1).Text})
@@ -120,10 +125,12 @@ Public Class InteractionTests
     End Sub
 
     ' The history window: the dispensings of the past year, newest first, up to IsougoCheckSuu
-    ' dates (today's prescription is the first); the current drugs are not added twice.
-    <Theory, InlineData(3), InlineData(1)>
-    Public Sub HistoryCheckTakesThePastYearUpToTheDateCount(ByVal Isuu As Integer)
+    ' dates (today's prescription is the first); the current drugs are not added twice, also when
+    ' the drugs have no D_picture and their D_kizyunCode is checked.
+    <Theory, InlineData(3, True), InlineData(1, True), InlineData(3, False)>
+    Public Sub HistoryCheckTakesThePastYearUpToTheDateCount(ByVal Isuu As Integer, ByVal Bpicture As Boolean)
         IniB.IsougoCheckSuu = Isuu
+        If Not Bpicture Then Sql.Exec(IniB.SdrugDB_Sien, "UPDATE DrugDatas SET D_picture=''")
         Choose("山田花子")
         frm.sougoRekiM.PerformClick()
         Dim Sexpect As New List(Of String) From {"ロキソプロフェン錠60mg[" & Stoday & "] × エノキサシン錠200 1", "ロキソプロフェン錠60mg[" & Stoday & "] × ボルタレンゲル1%[" & Stoday & "] 3"}
