@@ -160,10 +160,12 @@ Partial Module mainB
                     If objR2.HasRows Then   '明細の対象があるとき
 
                         Do While objR2.Read
-                            ' IN_ID, PU_1ID, PU_2ID and LO_ID are still the source IDs here, and
-                            ' PU_3ID and PU_4ID start at 0. The insurance, subsidy and lo_publics
-                            ' sections below rewrite them in place, so patients must be inserted
-                            ' before those sections run.
+                            ' IN_ID is the source ID negated, so that its rewrite below meets
+                            ' neither a new ID nor a patient already there. PU_1ID, PU_2ID and
+                            ' LO_ID are still the source IDs here, and PU_3ID and PU_4ID start at
+                            ' 0. The insurance, subsidy and lo_publics sections below rewrite
+                            ' them in place, so patients must be inserted before those sections
+                            ' run.
                             objCmd1A.CommandText = "INSERT INTO insu_custs (IC_custTelID,IC_customer,IC_furigana,IC_distinction," &
                                 "IC_birthdate,IC_kind,IC_kubun,IN_ID,PU_1ID,PU_2ID,PU_3ID,PU_4ID,LO_ID,IC_allergy,IC_dr_allergy," &
                                 "IC_heiyou,IC_otc_heiyou,IC_fukusayou,IC_taisitu,IC_address,IC_data,IC_mode,IC_memo,IC_comment," &
@@ -175,7 +177,7 @@ Partial Module mainB
                                 StrCheck(objR2.Item("IC_birthdate")) & "','" &
                                 StrCheck(objR2.Item("IC_kind")) & "','" &
                                 StrCheck(objR2.Item("IC_kubun")) & "'," &
-                                ValCheck(objR2.Item("IN_ID")) & "," &
+                                -ValCheck(objR2.Item("IN_ID")) & "," &
                                 ValCheck(objR2.Item("PU_1ID")) & "," &
                                 ValCheck(objR2.Item("PU_2ID")) & ",0,0," &
                                 ValCheck(objR2.Item("LO_ID")) & ",'" &
@@ -276,10 +278,10 @@ Partial Module mainB
                         'indexの作成・・患者Index
                         objCmd1A.CommandText = "UPDATE insu_custs SET IN_ID=" &
                                 ValCheck(objR2A.Item("max_ID")) & " WHERE IN_ID=" &
-                                ValCheck(objR1.Item("IN_ID"))
+                                -ValCheck(objR1.Item("IN_ID"))
 
                         Cut = objCmd1A.ExecuteNonQuery()
-                        ' Example: source IN_ID 17 becomes new ID 5. Patients with IN_ID 17 are
+                        ' Example: source IN_ID 17 becomes new ID 5. Patients with IN_ID -17 are
                         ' set to 5 above, and hokens rows with IH_ID 17 are later written with 5.
                         insu_old(ValCheck(objR1.Item("IN_ID"))) = ValCheck(objR2A.Item("max_ID"))
 
@@ -322,6 +324,9 @@ Partial Module mainB
             If objR1.IsClosed = False Then   'DataReaderを閉じる
                 objR1.Close()
             End If
+            ' A patient whose insurance was not imported gets 0, as hokens do.
+            objCmd1A.CommandText = "UPDATE insu_custs SET IN_ID=0 WHERE IN_ID<0"
+            Cut = objCmd1A.ExecuteNonQuery()
 
             '公費を登録
             'プログレスバーの表示設定

@@ -67,10 +67,11 @@ Public Class DatabaseTests
         Dim Snew As String = Sdir & "/new.mdb"
         Dialogs.Answer("OK")
         mainB.MakePrepareDbMain(Snew)
-        Sql.Exec(Snew, "INSERT INTO insurances (IN_ID,IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_syokumu) VALUES (1,'01010016','Z','9',30,'')")
+        Sql.Exec(Snew, "INSERT INTO insurances (IN_ID,IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_syokumu) VALUES (8,'01010016','Z','9',30,'')")
         Dialogs.Answer("No")
         Assert.True(mainB.CopyDbMain(Sold, Snew))
-        ' Insurance 7 and 9 arrive as new IDs after the one already there; patients and consultations point at them.
+        ' Insurance 7 and 9 arrive as 9 and 10, after the one already there (8); patients and
+        ' consultations point at them.
         Assert.Equal({"0311112222|06130011", "0322223333|39130011"}, Sql.Rows(Snew, "SELECT IC_custTelID, IN_insurance FROM insu_custs, insurances WHERE insu_custs.IN_ID = insurances.IN_ID ORDER BY IC_custTelID"))
         Assert.Equal({"CO1|06130011", "CO2|39130011"}, Sql.Rows(Snew, "SELECT CO_ID, IN_insurance FROM considerations, insurances WHERE CO_insu = IN_ID ORDER BY CO_ID"))
         Assert.Equal({"1"}, Sql.Rows(Snew, "SELECT COUNT(*) FROM insu_custs, publics WHERE PU_1ID = PU_ID AND PU_bangou = '1234567'"))
