@@ -325,7 +325,7 @@ ErrorHandle:
                 Do While Srezekoline <> ""
                     ' Scust_pres_heiyou is a comma-separated list consumed one entry per pass.
                     ' Sgene_count advances only when a drug is actually added.
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False), 0, 2) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False), ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False)

@@ -138,10 +138,12 @@ Public Class InteractionTests
         Assert.Equal(Sexpect, Hits())
     End Sub
 
-    ' BsougoSameCheck: a concomitant drug already prescribed is checked once; off, twice.
-    <Theory, InlineData(True, 2), InlineData(False, 4)>
-    Public Sub SameDrugIsCheckedOnceWithBsougoSameCheck(ByVal Bsame As Boolean, ByVal Ihits As Integer)
+    ' BsougoSameCheck: a concomitant drug already prescribed is checked once, also by its
+    ' D_kizyunCode when it has no D_picture; off, twice.
+    <Theory, InlineData(True, 2, True), InlineData(True, 2, False), InlineData(False, 4, True)>
+    Public Sub SameDrugIsCheckedOnceWithBsougoSameCheck(ByVal Bsame As Boolean, ByVal Ihits As Integer, ByVal Bpicture As Boolean)
         IniB.BsougoSameCheck = Bsame
+        If Not Bpicture Then Sql.Exec(IniB.SdrugDB_Sien, "UPDATE DrugDatas SET D_picture=''")
         Choose("山田花子")
         InsuDataB.Scust_pres_heiyou(InsuDataB.IpresNo) = "620000002,620000005,"
         frm.sougoM.PerformClick()
