@@ -325,7 +325,7 @@ ErrorHandle:
                 Do While Srezekoline <> ""
                     ' Scust_pres_heiyou is a comma-separated list consumed one entry per pass.
                     ' Sgene_count advances only when a drug is actually added.
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False), ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)), 0, 2) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, SougoCodeVD(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ",")), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False)
@@ -356,7 +356,7 @@ ErrorHandle:
                 Next
             Case 3
                 For Sgene_count = 0 To InsuDataB.Idrug_array_suu(InsuDataB.IpresNo)
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 2, False), ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)), 0, 2) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, SougoCodeVD(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count)), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, InsuDataB.Spres_drug(InsuDataB.IpresNo, 1, Sgene_count), 2, False)
@@ -372,7 +372,7 @@ ErrorHandle:
                 Next
                 Srezekoline = InsuDataB.Scust_pres_heiyou(InsuDataB.IpresNo)
                 Do While Srezekoline <> ""
-                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False), ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)), 0, 2) = False Then
+                    If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, SougoCodeVD(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ",")), 0, 2) = False Then
                         ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                         If Len(ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 12, False)) <> 12 Then
                             Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Usefle.LeftStr(Srezekoline, ","), 2, False)
@@ -409,7 +409,7 @@ ErrorHandle:
                                 Exit Do
                             End If
                         End If
-                        If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, If(Len(ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)) <> 12, ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 2, False), ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)), 0, 2) = False Then
+                        If IniB.BsougoSameCheck = False OrElse Usefle.SameElement(Sgene_rezeviSENinosan, SougoCodeVD(dr_kdcdCON, Format(dr_lezekr("D_ID"), "")), 0, 2) = False Then
                             ReDim Preserve Sgene_rezeviSENinosan(2, Sgene_count)
                             If Len(ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 12, False)) <> 12 Then
                                 Sgene_rezeviSENinosan(0, Sgene_count) = ConvDrugInsu(dr_kdcdCON, Format(dr_lezekr("D_ID"), ""), 2, False)
@@ -598,7 +598,6 @@ ErrorHandle:
         '  (2)相互禁忌対象医薬品汎用名称
         Dim Skizoku_gene(,) As String
         Dim retc As Integer = 0, k As Integer = 0, i As Integer = 0, KDrec_suu As Integer = 0
-        Dim rep_i As Integer = 0
         ReDim Skizoku_gene(-1, -1)
         retc = 0
         k = 0
@@ -619,13 +618,10 @@ ErrorHandle:
         '相互作用CSVファイル読み込み
         Dim parser2 As New Microsoft.VisualBasic.FileIO.TextFieldParser(Sfile_name, System.Text.Encoding.GetEncoding(932))
         Dim Sreadline() As String
-        Dim Ssave_kinki_yj As String
         parser2.TextFieldType = FileIO.FieldType.Delimited
         parser2.Delimiters = New String() {","}
         parser2.HasFieldsEnclosedInQuotes = True
         parser2.TrimWhiteSpace = True
-        Ssave_kinki_yj = ""
-        rep_i = 0
         '相互作用禁忌CSVファイル読み込み
         Do Until parser2.EndOfData = True 'データの終わりまで繰り返す。
             Sreadline = parser2.ReadFields() '現在の行をStringの配列として読み込む
@@ -644,7 +640,6 @@ ErrorHandle:
                             Skinki_gene_drug(6, i) = Sreadline(4)
                             Skinki_gene_drug(7, i) = Sreadline(7)
                             i += 1
-                            Ssave_kinki_yj = Sreadline(2)
                         End If
                     Next
                 End If
@@ -778,6 +773,12 @@ ErrorHandle:
         If Sougo_cmd Is Nothing = False Then Sougo_cmd.Dispose()
         CloseNewSougoCON(CON_sougo)
     End Sub
+    ' The code that a row of KinkiDrugCheckVD's list stores for drug Sid: its kind-12 code when
+    ' that has 12 characters, else its kind-2 code.
+    Private Function SougoCodeVD(ByRef con As OleDb.OleDbConnection, ByVal Sid As String) As String
+        SougoCodeVD = ConvDrugInsu(con, Sid, 12, False)
+        If Len(SougoCodeVD) <> 12 Then SougoCodeVD = ConvDrugInsu(con, Sid, 2, False)
+    End Function
     Private Sub KinkiHitShowVD(ByRef Index As Integer)
         '相互作用表示(水平配列メンバー指定)
         Dim rec_suu As Integer = 0, SPositionT_VD As Integer
