@@ -160,12 +160,11 @@ Partial Module mainB
                     If objR2.HasRows Then   '明細の対象があるとき
 
                         Do While objR2.Read
-                            ' IN_ID is the source ID negated, so that its rewrite below meets
-                            ' neither a new ID nor a patient already there. PU_1ID, PU_2ID and
-                            ' LO_ID are still the source IDs here, and PU_3ID and PU_4ID start at
-                            ' 0. The insurance, subsidy and lo_publics sections below rewrite
-                            ' them in place, so patients must be inserted before those sections
-                            ' run.
+                            ' IN_ID, PU_1ID, PU_2ID and LO_ID are the source IDs negated, so that
+                            ' their rewrites below meet neither a new ID nor a patient already
+                            ' there. PU_3ID and PU_4ID start at 0. The insurance, subsidy and
+                            ' lo_publics sections below rewrite them in place, so patients must be
+                            ' inserted before those sections run.
                             objCmd1A.CommandText = "INSERT INTO insu_custs (IC_custTelID,IC_customer,IC_furigana,IC_distinction," &
                                 "IC_birthdate,IC_kind,IC_kubun,IN_ID,PU_1ID,PU_2ID,PU_3ID,PU_4ID,LO_ID,IC_allergy,IC_dr_allergy," &
                                 "IC_heiyou,IC_otc_heiyou,IC_fukusayou,IC_taisitu,IC_address,IC_data,IC_mode,IC_memo,IC_comment," &
@@ -178,9 +177,9 @@ Partial Module mainB
                                 StrCheck(objR2.Item("IC_kind")) & "','" &
                                 StrCheck(objR2.Item("IC_kubun")) & "'," &
                                 -ValCheck(objR2.Item("IN_ID")) & "," &
-                                ValCheck(objR2.Item("PU_1ID")) & "," &
-                                ValCheck(objR2.Item("PU_2ID")) & ",0,0," &
-                                ValCheck(objR2.Item("LO_ID")) & ",'" &
+                                -ValCheck(objR2.Item("PU_1ID")) & "," &
+                                -ValCheck(objR2.Item("PU_2ID")) & ",0,0," &
+                                -ValCheck(objR2.Item("LO_ID")) & ",'" &
                                 StrCheck(objR2.Item("IC_allergy")) & "','" &
                                 StrCheck(objR2.Item("IC_dr_allergy")) & "','" &
                                 StrCheck(objR2.Item("IC_heiyou")) & "','" &
@@ -373,22 +372,22 @@ Partial Module mainB
                         'indexの作成・・患者Index
                         objCmd1A.CommandText = "UPDATE insu_custs SET PU_1ID=" &
                                 ValCheck(objR2A.Item("max_ID")) & " WHERE PU_1ID=" &
-                                ValCheck(objR1.Item("PU_ID"))
+                                -ValCheck(objR1.Item("PU_ID"))
                         Cut = objCmd1A.ExecuteNonQuery()
 
                         objCmd1A.CommandText = "UPDATE insu_custs SET PU_2ID=" &
                                 ValCheck(objR2A.Item("max_ID")) & " WHERE PU_2ID=" &
-                                ValCheck(objR1.Item("PU_ID"))
+                                -ValCheck(objR1.Item("PU_ID"))
                         Cut = objCmd1A.ExecuteNonQuery()
 
                         objCmd1A.CommandText = "UPDATE insu_custs SET PU_3ID=" &
                                 ValCheck(objR2A.Item("max_ID")) & " WHERE PU_3ID=" &
-                                ValCheck(objR1.Item("PU_ID"))
+                                -ValCheck(objR1.Item("PU_ID"))
                         Cut = objCmd1A.ExecuteNonQuery()
 
                         objCmd1A.CommandText = "UPDATE insu_custs SET PU_4ID=" &
                                 ValCheck(objR2A.Item("max_ID")) & " WHERE PU_4ID=" &
-                                ValCheck(objR1.Item("PU_ID"))
+                                -ValCheck(objR1.Item("PU_ID"))
                         Cut = objCmd1A.ExecuteNonQuery()
 
                         ' pu_old feeds the PU_ID of kouhi1s through kouhi4s copied later.
@@ -444,15 +443,16 @@ Partial Module mainB
                     'indexの作成・・患者Index
                     objCmd1A.CommandText = "UPDATE insu_custs SET LO_ID=" &
                             ValCheck(objR2A.Item("max_ID")) & " WHERE LO_ID=" &
-                            ValCheck(objR1.Item("LO_ID"))
+                            -ValCheck(objR1.Item("LO_ID"))
                     Cut = objCmd1A.ExecuteNonQuery()
 
                     ' This UPDATE runs on objCmd2, which is bound to the temporary copy, so it
-                    ' rewrites CO_lo_pub in the copy's considerations. The considerations copied
-                    ' later therefore already carry the new LO_ID. Working on a copy keeps these
-                    ' edits out of the file named by Soldname.
+                    ' rewrites CO_lo_pub in the copy's considerations, negated until the loop
+                    ' ends so that a later old ID cannot meet it. The considerations copied
+                    ' later therefore carry the new LO_ID. Working on a copy keeps these edits
+                    ' out of the file named by Soldname.
                     objCmd2.CommandText = "UPDATE considerations SET CO_lo_pub=" &
-                           ValCheck(objR2A.Item("max_ID")) & " WHERE CO_lo_pub=" &
+                           -ValCheck(objR2A.Item("max_ID")) & " WHERE CO_lo_pub=" &
                            ValCheck(objR1.Item("LO_ID"))
 
                     Cut = objCmd2.ExecuteNonQuery()
@@ -464,6 +464,13 @@ Partial Module mainB
             If objR1.IsClosed = False Then   'DataReaderを閉じる
                 objR1.Close()
             End If
+            objCmd2.CommandText = "UPDATE considerations SET CO_lo_pub=-CO_lo_pub WHERE CO_lo_pub<0"
+            Cut = objCmd2.ExecuteNonQuery()
+            ' A patient whose subsidy or local subsidy was not imported gets 0, as with IN_ID.
+            For Each Sfield As String In {"PU_1ID", "PU_2ID", "LO_ID"}
+                objCmd1A.CommandText = "UPDATE insu_custs SET " & Sfield & "=0 WHERE " & Sfield & "<0"
+                Cut = objCmd1A.ExecuteNonQuery()
+            Next
         End If
 
         '病院の対象
