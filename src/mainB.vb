@@ -323,9 +323,6 @@ Partial Module mainB
             If objR1.IsClosed = False Then   'DataReaderを閉じる
                 objR1.Close()
             End If
-            ' A patient whose insurance was not imported gets 0, as hokens do.
-            objCmd1A.CommandText = "UPDATE insu_custs SET IN_ID=0 WHERE IN_ID<0"
-            Cut = objCmd1A.ExecuteNonQuery()
 
             '公費を登録
             'プログレスバーの表示設定
@@ -466,8 +463,9 @@ Partial Module mainB
             End If
             objCmd2.CommandText = "UPDATE considerations SET CO_lo_pub=-CO_lo_pub WHERE CO_lo_pub<0"
             Cut = objCmd2.ExecuteNonQuery()
-            ' A patient whose subsidy or local subsidy was not imported gets 0, as with IN_ID.
-            For Each Sfield As String In {"PU_1ID", "PU_2ID", "LO_ID"}
+            ' A patient whose insurance, subsidy or local subsidy was not imported gets 0, as
+            ' hokens do.
+            For Each Sfield As String In {"IN_ID", "PU_1ID", "PU_2ID", "LO_ID"}
                 objCmd1A.CommandText = "UPDATE insu_custs SET " & Sfield & "=0 WHERE " & Sfield & "<0"
                 Cut = objCmd1A.ExecuteNonQuery()
             Next
