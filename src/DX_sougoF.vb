@@ -77,10 +77,15 @@ Public Class DX_sougoF
                 'progressFが削除していない場合、削除する
                 progressF.Close()
             End If
+            Me.Bcheck = Bcheck
             If Bcheck = False Then
                 Me.kinkiLI.Items.Add("該当する医薬品はありませんでした。")
             End If
         Catch ex As Exception
+            If progressF IsNot Nothing Then
+                progressF.Close()
+            End If
+            MsgBox(ex.Message)
         Finally
         End Try
     End Sub
@@ -200,6 +205,9 @@ Public Class DX_sougoF
         Dim rowitem As DictionaryEntry
 
         If (mainB.Igrade > 3) Then
+            If Not Bcheck Then
+                Exit Sub
+            End If
             If IsougoKind = 1 Then
                 Call ChangeLI_CSV()
             Else
