@@ -11,6 +11,7 @@ Public Class DrugImportF
     Private LInetHnd As Integer
     Private Sdrug_data As String
     Private Skekka As String
+    Private appMutex As Threading.Mutex
 
     Private Sub auto_hensyuB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles auto_hensyuB.Click
         Dim Sall As String = ""
@@ -80,6 +81,11 @@ Public Class DrugImportF
         GuideRelationBackGu("DataMaintenanceDrugUpdate", "", "")
 
         e.Cancel = Cancel
+        If e.Cancel = False AndAlso appMutex IsNot Nothing Then
+            appMutex.ReleaseMutex()
+            appMutex.Close()
+            appMutex = Nothing
+        End If
     End Sub
 
     Private Sub DrugImportF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -90,8 +96,10 @@ Public Class DrugImportF
             MsgBox("二重起動はできません。")
             FormZolder()
             Application.Exit()
+            mutex.Close()
+        Else
+            appMutex = mutex
         End If
-        mutex.Close()
         Frm_Center(Me)
         FormEnabledGuide("DrugImportF", False)
     End Sub
@@ -150,6 +158,8 @@ Public Class DrugImportF
         dataRT.Text = Sall
         Exit Sub
 FileOpen_Err:
+        MsgBox(Err.Number & " - " & ErrorToString(Err.Number))
+        If lret <> 0 Then FileClose(lret)
         Exit Sub
     End Sub
     Private Sub writeB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles writeB.Click
@@ -262,6 +272,15 @@ FileOpen_Err:
         DrugDB_Change = True
         Exit Function
 Catch_error:
+        If dr_idrREA IsNot Nothing AndAlso dr_idrREA.IsClosed = False Then
+            dr_idrREA.Close()
+        End If
+        If dr_icCO0 IsNot Nothing Then
+            dr_icCO0.Dispose()
+        End If
+        If dr_icCO1 IsNot Nothing Then
+            dr_icCO1.Dispose()
+        End If
         DrugDB_Change = False    '分一の場合エラーになる
         Exit Function
     End Function
@@ -336,7 +355,15 @@ Catch_error:
         Exit Function
 
 Catch_error:    '新薬価品インポート以外の場合ここに来る
-        Resume Next
+        If dr_idrREA IsNot Nothing AndAlso dr_idrREA.IsClosed = False Then
+            dr_idrREA.Close()
+        End If
+        If dr_icCO0 IsNot Nothing Then
+            dr_icCO0.Dispose()
+        End If
+        If dr_icCO1 IsNot Nothing Then
+            dr_icCO1.Dispose()
+        End If
         DrugDB2_Change = False
         Exit Function
     End Function
@@ -373,6 +400,7 @@ Catch_error:    '新薬価品インポート以外の場合ここに来る
             If Yakka_Update(dr_yuCON) = False Then
                 mainB.CloseNewDrugCON(dr_yuCON)
                 MsgBox("薬価データ更新に失敗しました。")
+                Exit Sub
             End If
             mainB.CloseNewDrugCON(dr_yuCON)
             If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\TaData\Temporary\YakkaChange.dat") = True Then
@@ -401,6 +429,7 @@ Catch_error:    '新薬価品インポート以外の場合ここに来る
         ReDim StrATT(1)
         ReDim StrArray(1)
         dr_yaC_lret = 0
+        Skekka = ""
         On Error GoTo YakkaChange_err
         If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\TaData\Temporary\YakkaChange.dat") Then
             iline = System.IO.File.ReadAllLines(mainB.SinfoDir & "\TaData\Temporary\YakkaChange.dat", System.Text.Encoding.GetEncoding("shift_jis"))
@@ -451,7 +480,19 @@ Catch_error:    '新薬価品インポート以外の場合ここに来る
         Return True
 YakkaChange_err:
         Skekka += "***更新失敗***　　 　"
-        Resume Next
+        If dr_ycrea IsNot Nothing AndAlso dr_ycrea.IsClosed = False Then
+            dr_ycrea.Close()
+        End If
+        If dr_ycCO0 IsNot Nothing Then
+            dr_ycCO0.Dispose()
+        End If
+        If dr_ycCO1 IsNot Nothing Then
+            dr_ycCO1.Dispose()
+        End If
+        Cursor.Current = Cursors.Default
+        dataRT.Font = Font10
+        dataRT.Text = Skekka
+        Yakka_Update = False
         Exit Function
     End Function
 
