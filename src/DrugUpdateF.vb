@@ -74,6 +74,8 @@ Public Class DrugUpdateF
             MsgBox("英語説明文ファイルが存在すします。" & vbCrLf _
                  & "このまま英語説明文データを更新する場合は「更新開始」ボタンを、" & vbCrLf _
                  & "最新の更新ファイルをダウンロードする場合は「キャンセル」ボタンをクリックして更新ファイルを削除し、新たにダウンロードして更新してください。")
+
+            Call FormEnabledGuide("DrugUpdateF", False)  '戻り
             Exit Sub
         End If
 
@@ -103,6 +105,7 @@ Public Class DrugUpdateF
             If Drug_Update(dr_duCON) = False Then
                 CloseNewDrugCON(dr_duCON) 'new データベースの接続を閉じる
                 MsgBox("医薬品データ更新に失敗しました。")
+                Exit Sub
             End If
             CloseNewDrugCON(dr_duCON) 'new データベースの接続を閉じる
 
@@ -129,10 +132,14 @@ Public Class DrugUpdateF
 
             If General_Update(dr_guCON) = False Then
                 MsgBox("一般名データ更新に失敗しました。")
+                CloseNewDrugCON(dr_guCON)
+                Exit Sub
             End If
 
             If Exception_Update(dr_guCON) = False Then
                 MsgBox("一般名例外コードデータ更新に失敗しました。")
+                CloseNewDrugCON(dr_guCON)
+                Exit Sub
             End If
             CloseNewDrugCON(dr_guCON) 'new データベースの接続を閉じる
 
@@ -156,6 +163,7 @@ Public Class DrugUpdateF
             If English_Update(us_duCON) = False Then
                 CloseNewDrugCON(us_duCON) 'new データベースの接続を閉じる
                 MsgBox("英語説明文データ更新に失敗しました。")
+                Exit Sub
             End If
             CloseNewDrugCON(us_duCON) 'new データベースの接続を閉じる
             If My.Computer.FileSystem.FileExists(SinfoDir + "\TaData\Temporary\UpdateEng_drDB.mdb") Then
@@ -172,6 +180,7 @@ Public Class DrugUpdateF
             If English_UpdateYou(ur_duCON) = False Then
                 CloseNewYouhouCON(ur_duCON) 'new データベースの接続を閉じる
                 MsgBox("英語用法データ更新に失敗しました。")
+                Exit Sub
             End If
             CloseNewYouhouCON(ur_duCON) 'new データベースの接続を閉じる
             If My.Computer.FileSystem.FileExists(SinfoDir + "\TaData\Temporary\JpEnYouhou.txt") Then
@@ -767,7 +776,10 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Skekka = Skekka & "***更新失敗***　　 　"
-        Resume Next
+        If oldDrugCON IsNot Nothing Then oldDrugCON.Close()
+        Cursor.Current = Cursors.Default
+        dataRT.Text = Skekka
+        Drug_Update = False
     End Function
 
     Private Function General_Update(ByRef dr_guCON As OleDbConnection) As Boolean
@@ -893,7 +905,7 @@ err_Renamed:
 
 
             '廃止'
-            dr_guGR.CommandText = "SELECT * FROM DrugGenerals WHERE G_Flug=0"
+            dr_guGR.CommandText = "SELECT * FROM DrugGenerals WHERE G_Flug=0 AND (G_haisiDate IS NULL OR LEN(G_haisiDate)<1)"
             dr_guGR.Parameters.Clear()
             dr_guDR = dr_guGR.ExecuteReader
             If dr_guDR.HasRows Then
@@ -925,7 +937,9 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Skekka = Skekka & "***更新失敗***　　 　"
-        Resume Next
+        Cursor.Current = Cursors.Default
+        dataRT.Text = Skekka
+        General_Update = False
     End Function
     Private Function Exception_Update(ByRef dr_guCON As OleDbConnection) As Boolean
 
@@ -1023,7 +1037,9 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Skekka = Skekka & "***更新失敗***　　 　"
-        Resume Next
+        Cursor.Current = Cursors.Default
+        dataRT.Text = Skekka
+        Exception_Update = False
     End Function
     Private Function English_Update(ByRef dr_euCON As OleDbConnection) As Boolean
         Dim Dr_duCMD As OleDbCommand
@@ -1112,7 +1128,10 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Skekka = Skekka & "***更新失敗***　　 　"
-        Resume Next
+        If oldDrugCON IsNot Nothing Then oldDrugCON.Close()
+        Cursor.Current = Cursors.Default
+        dataRT.Text = Skekka
+        English_Update = False
     End Function
 
     Private Function English_UpdateYou(ByRef you_euyCON As OleDbConnection) As Boolean
@@ -1134,7 +1153,7 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Skekka = Skekka & "***更新失敗***　　 　"
-        Resume Next
+        English_UpdateYou = False
     End Function
 
     Private Sub En_UpYou(ByRef you_euyCON As OleDbConnection, ByVal Syou() As String, ByVal Stabl As String, ByVal Sjp As String, ByVal Sen As String)
