@@ -78,6 +78,7 @@ Public Class PrintFontDel
                 End If
             Next i1
         End If
+        Hfont.Dispose()
         ChDelString = Smozi
     End Function
 End Class
