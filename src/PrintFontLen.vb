@@ -70,6 +70,7 @@ Public Class PrintFontLen
         x1 = sizef1.Width
         While x1 > SIlength
             Ifont_size = Ifont_size - 1 '文字の大きさを調整
+            Hfont.Dispose()
             Hfont = New Font(Sfont_name, Ifont_size)
             sizef1 = e.Graphics.MeasureString(Smozi, Hfont)
             x1 = sizef1.Width
@@ -93,6 +94,7 @@ Public Class PrintFontLen
         x1 = sizef1.Width
         While x1 > SIlength
             Ifont_size = Ifont_size - 1 '文字の大きさを調整
+            Hfont.Dispose()
             Hfont = New Font(Sfont_name, Ifont_size)
             sizef1 = e.Graphics.MeasureString(Smozi, Hfont)
             x1 = sizef1.Width
