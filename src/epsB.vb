@@ -357,16 +357,17 @@ EXTGIRI:
     End Function
     Public Sub CreateKeys(ByRef publicKey As String, ByRef privateKey As String)
         ' 鍵を作成する
-        Dim rsa As New RSACryptoServiceProvider()
+        Using rsa As New RSACryptoServiceProvider(2048)
         publicKey = rsa.ToXmlString(False)
         ' Passing True includes the private parameters in the XML.
         privateKey = rsa.ToXmlString(True)
+        End Using
     End Sub
     Public Function Encrypt2(ByVal str As String, ByVal publicKey As String) As String
         ' Encrypt with False uses PKCS#1 v1.5 padding, so the plaintext may be at most the key
         ' size in bytes minus 11. For example, a 1024-bit key allows 117 bytes, or about 39
         ' Japanese characters at 3 UTF-8 bytes each.
-        Dim rsa As New RSACryptoServiceProvider()
+        Using rsa As New RSACryptoServiceProvider()
         ' XML形式の公開鍵を読み込む
         rsa.FromXmlString(publicKey)
         ' 文字列をバイト型配列に変換する
@@ -375,14 +376,16 @@ EXTGIRI:
         Dim encryptData As Byte() = rsa.Encrypt(data, False)
         ' BASE64でデータを戻す
         Return Convert.ToBase64String(encryptData)
+        End Using
     End Function
     Public Function CreateKeys2(ByVal containerName As String) As String
         Dim cp As New CspParameters()
         cp.KeyContainerName = containerName
         ' A named container loads the persisted key if one exists and creates it otherwise. Only
         ' the public part is returned.
-        Dim rsa As New RSACryptoServiceProvider(cp)
-        Return rsa.ToXmlString(False)
+        Using rsa As New RSACryptoServiceProvider(cp)
+            Return rsa.ToXmlString(False)
+        End Using
     End Function
     Public Function Decrypt(ByVal str As String, ByVal containerName As String) As String
         ' 鍵コンテナを指定する
@@ -390,13 +393,14 @@ EXTGIRI:
         cp.KeyContainerName = containerName
         ' The string must have been encrypted with the public key of this same container, using
         ' padding False as in Encrypt2.
-        Dim rsa As New RSACryptoServiceProvider(cp)
+        Using rsa As New RSACryptoServiceProvider(cp)
         ' Base64形式の文字列をバイト配列に戻す
         Dim data As Byte() = Convert.FromBase64String(str)
         ' 復号化する
         Dim decryptData As Byte() = rsa.Decrypt(data, False)
         ' バイト配列を文字列に戻す
         Return Encoding.UTF8.GetString(decryptData)
+        End Using
     End Function
     Public Sub DeleteKeys(ByVal containerName As String)
         Dim cp As New CspParameters()
@@ -414,7 +418,7 @@ EXTGIRI:
         ' ハッシュ値を計算する
         Dim sha1 As New SHA1Managed()
         Dim hash As Byte() = sha1.ComputeHash(data)
-        Dim rsa As New RSACryptoServiceProvider()
+        Using rsa As New RSACryptoServiceProvider()
         '秘密鍵を指定
         rsa.FromXmlString(privateKey)
         ' The hash is computed separately, so the name given to SetHashAlgorithm must match the
@@ -426,6 +430,7 @@ EXTGIRI:
         Dim signature As Byte() = rsaFormatter.CreateSignature(hash)
         'Base64形式に変換
         Return Convert.ToBase64String(signature)
+        End Using
     End Function
     Public Function VerifyDigitalSignature(ByVal message As String, ByVal signature As String, ByVal publicKey As String) As Boolean
         ' バイト列に変換
@@ -433,7 +438,7 @@ EXTGIRI:
         ' ハッシュ値を計算する
         Dim sha1 As New SHA1Managed()
         Dim hash As Byte() = sha1.ComputeHash(data)
-        Dim rsa As New RSACryptoServiceProvider()
+        Using rsa As New RSACryptoServiceProvider()
         '公開鍵を指定
         rsa.FromXmlString(publicKey)
         '署名検証の設定をする
@@ -442,6 +447,7 @@ EXTGIRI:
         rsaDeformatter.SetHashAlgorithm("SHA1")
         'Base64形式からバイト型配列に変換し、検証する
         Return rsaDeformatter.VerifySignature(hash, Convert.FromBase64String(signature))
+        End Using
     End Function
     ''' <summary>
     ''' Signs and verifies a fixed message with a freshly created key pair, and writes the result to
