@@ -21,10 +21,10 @@ Partial Public Class epsF
             MsgBox("SinfoDir & \Prescription\EPSsiDIM02req.datファイルが見つかりませんでした。")
             Exit Sub
         End If
-        ' A failed read only shows this message. The steps below still run, using whatever
-        ' SxlmMaster holds at that point.
+        ' A failed read shows this message and ends the handler, so no request file is written.
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM02req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
