@@ -57,7 +57,7 @@ Partial Public Class epsF
             Exit Sub
         End If
 
-        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP01req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP01req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。") : Exit Sub
         oqsB.SxlmData = Nothing
         ' SxlmData gets one row per entry of the master's second dimension and a single column.
         ReDim oqsB.SxlmData(oqsB.SxlmMaster.GetUpperBound(1), 0)
@@ -70,9 +70,8 @@ Partial Public Class epsF
 
         oqsB.SxlmData(0, 0) = ""
         oqsB.SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '42AAAAAAAAAA
-        ' In "hh" the hour is on a 12-hour clock with no AM/PM marker, so a request made at 13:05
-        ' carries "01" just as one made at 01:05 does.
-        oqsB.SxlmData(2, 0) = "TAdmp01_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss")
+        ' In "HH" the hour is on a 24-hour clock, so a request made at 13:05 carries "13".
+        oqsB.SxlmData(2, 0) = "TAdmp01_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss")
         ' The header part is built while slots 3 and up are still empty strings, before the
         ' customer data fills them.
         sDmp01reqS = oqsB.MakeXml(0, oqsB.SxlmMaster.GetUpperBound(1))
@@ -80,6 +79,7 @@ Partial Public Class epsF
 
         ' This connection is closed below on both the success and the failure branch.
         Dim odbc_conn As System.Data.OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
+        Try
 
         '------------------------
         '顧客から電決qrの取り込み
@@ -114,7 +114,9 @@ Partial Public Class epsF
             sMSG_ = sMSG_ & cust_eps_nameCO0.Text & "様のデータ読み込みに失敗しました" & vbCrLf
         End If
         '----------------------------
+        Finally
         mainB.CloseNewTyouzaiCON(odbc_conn)
+        End Try
 
         MsgBox(sMSG_)
 
@@ -168,7 +170,7 @@ Partial Public Class epsF
             Exit Sub
         End If
 
-        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP02req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP02req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。") : Exit Sub
         oqsB.SxlmData = Nothing
         ReDim oqsB.SxlmData(oqsB.SxlmMaster.GetUpperBound(1), 0)
 
@@ -178,7 +180,7 @@ Partial Public Class epsF
 
         oqsB.SxlmData(0, 0) = ""
         oqsB.SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '42AAAAAAAAAA
-        oqsB.SxlmData(2, 0) = "TAdmp02_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss")
+        oqsB.SxlmData(2, 0) = "TAdmp02_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss")
         sDmp02reqS = oqsB.MakeXml(0, oqsB.SxlmMaster.GetUpperBound(1))
         K_ = 0
 
@@ -222,7 +224,7 @@ Partial Public Class epsF
             Exit Sub
         End If
 
-        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP03req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+        If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDMP03req.dat") = False Then MsgBox("XMLマスターファイルの読み込みに失敗しました。") : Exit Sub
         oqsB.SxlmData = Nothing
         ReDim oqsB.SxlmData(oqsB.SxlmMaster.GetUpperBound(1), 0)
 
@@ -232,7 +234,7 @@ Partial Public Class epsF
 
         oqsB.SxlmData(0, 0) = ""
         oqsB.SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '42AAAAAAAAAA
-        oqsB.SxlmData(2, 0) = "TAdmp03_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss")
+        oqsB.SxlmData(2, 0) = "TAdmp03_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss")
         sDmp03reqS = oqsB.MakeXml(0, oqsB.SxlmMaster.GetUpperBound(1))
         K_ = 0
 
