@@ -20,6 +20,7 @@ Partial Public Class epsF
     Public WithEvents DIM12resB As System.Windows.Forms.Button
     Public WithEvents DIM12reqB As System.Windows.Forms.Button
     Public WithEvents Button1 As System.Windows.Forms.Button
+    Private processMutex As System.Threading.Mutex
 
     Private Sub cust_eqs_nameCO_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cust_eps_nameCO0.Enter
         Dim objCO = CType(sender, ComboBox)
@@ -109,6 +110,15 @@ Err_Renamed:
         Me.cust_eps_nameCO0.BringToFront()
     End Sub
 
+    Private Sub epsF_ReleaseProcessMutex(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Not IsNothing(processMutex) Then
+            'ミューテックスを解放する
+            processMutex.ReleaseMutex()
+            processMutex.Close()
+            processMutex = Nothing
+        End If
+    End Sub
+
     Private Sub epsF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormInstance = Me
         Dim checkDifferentProcesses As New System.Threading.Mutex(False, Application.ProductName)
@@ -119,9 +129,10 @@ Err_Renamed:
             MsgBox("二重起動はできません。")
             FormZolder()
             Application.Exit()
+            Exit Sub
         End If
-        'ミューテックスを解放する
-        checkDifferentProcesses.Close()
+        'ミューテックスを終了時まで保持する
+        processMutex = checkDifferentProcesses
 
         Call Frm_Center(Me)
 
@@ -294,7 +305,7 @@ ErrL:
                                 End If
                             End If
 
-                            Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i).Value = strArrayV
+                            Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i).Value = strArrayV
 
                         ElseIf (Format(.Rows(i).HeaderCell.Value, "") = "PrescriptionSign") Or
                             (Format(.Rows(i).HeaderCell.Value, "") = "DispensingSign") Then
@@ -313,13 +324,13 @@ ErrL:
                                     MsgBox("Dispensing検証失敗")
                                 End If
                             End If
-                            Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i).Value = SlevelPreData(i, j, k)
+                            Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i).Value = SlevelPreData(i, j, k)
                         Else
                             If (Format(.Rows(i).HeaderCell.Value, "") = "ConversionPharmaceuticalCode") Then
                                 If Not IsNothing(SconversionChPharmaData) Then
                                     If Val(SconversionChPharmaData(0, 0, 0)) = i Then
-                                        Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i + 1).Value = SconversionChPharmaData(1, 0, 0)
-                                        Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i + 2).Value = SconversionChPharmaData(2, 0, 0)
+                                        Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i + 1).Value = SconversionChPharmaData(1, 0, 0)
+                                        Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i + 2).Value = SconversionChPharmaData(2, 0, 0)
                                     End If
                                 End If
 
@@ -344,7 +355,7 @@ ErrL:
                                         End If
                                     End If
                                 End If
-                                Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i).Value = cvrtV
+                                Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i).Value = cvrtV
 
                             ElseIf (Format(.Rows(i).HeaderCell.Value, "") = "ConversionYJcode") Then
                                 cvrtYak = ""
@@ -367,11 +378,11 @@ ErrL:
                                         End If
                                     End If
                                 End If
-                                Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i).Value = cvrtYak
+                                Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i).Value = cvrtYak
 
                             Else
                                 If Not IsNothing(SlevelPreData(i, j, k)) AndAlso Len(SlevelPreData(i, j, k)) > 0 Then
-                                    Me.eps2DGV.Item(((j + 1) * (k + 1)) - 1, i).Value = SlevelPreData(i, j, k)
+                                    Me.eps2DGV.Item((j * (SlevelPreData.GetUpperBound(2) + 1)) + k, i).Value = SlevelPreData(i, j, k)
                                 End If
                             End If
                         End If
