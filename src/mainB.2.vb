@@ -69,6 +69,7 @@ Partial Module mainB
         sqlComm.Connection = cn_custsubD
         cmd.Connection = cn
         ' The row count is read first only to scale the progress bar.
+        Try
         sqlComm.CommandText = "SELECT COUNT(*) as Cut FROM yakurekis"
         iMaxCount = 0
         iCount = 0
@@ -162,7 +163,8 @@ Partial Module mainB
                 progressF.indicateP.Left = (-1 * progressF.baseP.Width) + ((progressF.baseP.Width * iCount) / iMaxCount)
             Loop
         End If
-        If scn_custsub.IsClosed = False Then scn_custsub.Close()
+        Finally
+        If Not (scn_custsub Is Nothing) AndAlso scn_custsub.IsClosed = False Then scn_custsub.Close()
         '----------------
         If Not (progressF Is Nothing) Then
             progressF.Close()   '処理状況表示フォーム
@@ -173,6 +175,7 @@ Partial Module mainB
         If Not (cn_custsubD Is Nothing) Then cn_custsubD.Close()
         If Not (cmd Is Nothing) Then cmd.Dispose()
         If Not (cn Is Nothing) Then cn.Close()
+        End Try
         ' Every path that reaches here has set bRetB to True. Any failure leaves by an exception,
         ' so a caller never receives False.
         Return bRetB
@@ -219,6 +222,7 @@ Partial Module mainB
         progressF.memoL.Text = "用法データコピー中"
         Application.DoEvents()
         '---------------------
+        Try
         sqlComm.CommandText = "SELECT * FROM naifukus ORDER BY NA_ID"
         scn_custsub = sqlComm.ExecuteReader
         If scn_custsub.HasRows Then
@@ -455,7 +459,8 @@ Partial Module mainB
                 iInsRecCount = cmd.ExecuteNonQuery
             Loop
         End If
-        If scn_custsub.IsClosed = False Then scn_custsub.Close()
+        Finally
+        If Not (scn_custsub Is Nothing) AndAlso scn_custsub.IsClosed = False Then scn_custsub.Close()
         '----------------
         progressF.indicateP.Left = (-1 * progressF.baseP.Width) + (progressF.baseP.Width * 10 / 10)
         If Not (progressF Is Nothing) Then
@@ -467,6 +472,7 @@ Partial Module mainB
         If Not (cn_custsubD Is Nothing) Then cn_custsubD.Close()
         If Not (cmd Is Nothing) Then cmd.Dispose()
         If Not (cn Is Nothing) Then cn.Close()
+        End Try
         Return bRetB
     End Function
 
