@@ -6,9 +6,9 @@ Partial Module mainB
     ''' <summary>
     ''' Builds a new dispensing database at Sfilename by creating the file and then appending tables
     ''' one by one. The order matters: every table named by a relation is appended before the table
-    ''' that declares the relation. If any step throws, the remaining tables are skipped without
-    ''' notice, tables already appended stay in the file, and the completion message does not
-    ''' appear.
+    ''' that declares the relation. If any step throws, the remaining tables are skipped and an
+    ''' error message is shown, tables already appended stay in the file, and the completion
+    ''' message does not appear.
     ''' </summary>
     Public Sub MakePrepareDbMain(ByVal Sfilename As String)
         Dim cat As New ADOX.Catalog
@@ -21,8 +21,8 @@ Partial Module mainB
 
         Try
             ' Create makes the database file and fails when a file already exists at that path. In
-            ' that case the Catch below takes the exception, no tables are added and no message is
-            ' shown.
+            ' that case the Catch below takes the exception, no tables are added and an error
+            ' message is shown.
             cat.Create(strConnection)
 
             ' recepts is keyed by the 13-character RE_ID. No relation in this method names
@@ -523,7 +523,9 @@ Partial Module mainB
             ' This line is reached only when every table above was appended without an exception.
             MsgBox("調剤データーベースを作成しました。")
         Catch ex As Exception
-
+            MsgBox("調剤データーベースの作成に失敗しました。" & vbCrLf & ex.Message)
+        Finally
+            If cat.ActiveConnection IsNot Nothing Then cat.ActiveConnection.Close()
         End Try
     End Sub
 

@@ -176,12 +176,16 @@ Namespace Global.ADOX
     Public Class Catalog
         Friend Spath As String
         Public ReadOnly Tables As New Tables With {.Cat = Me}
+        ' As in ADOX, Create leaves a connection to the new file open here; the caller closes it.
+        Public ActiveConnection As Object
 
         ' Makes the database file; as in ADOX, an existing file is an error.
         Public Sub Create(ByVal ConnectString As String)
             Spath = Global.System.Data.OleDb.OleDbConnection.DataSource(ConnectString)
             If IO.File.Exists(Spath) Then Throw New InvalidOperationException("Database already exists.")
             IO.File.Create(Spath).Close()
+            ActiveConnection = New Global.System.Data.OleDb.OleDbConnection With {.ConnectionString = ConnectString}
+            ActiveConnection.Open()
         End Sub
     End Class
 
