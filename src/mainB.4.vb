@@ -394,7 +394,7 @@ Partial Module mainB
         con_Stri = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & SyouhouDB & ";Jet OLEDB:Engine Type=5;"
 
         ' Catalog.Create throws if the file already exists. Any exception here ends the method
-        ' silently in the empty Catch. Tables appended before a failure remain in the file, and
+        ' and its message is shown. Tables appended before a failure remain in the file, and
         ' the closing message is not shown.
         Try
 
@@ -892,7 +892,9 @@ Partial Module mainB
             MsgBox("Youhou データーベースを作成しました。")
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        Finally
+            If Not Catalog1.ActiveConnection Is Nothing Then Catalog1.ActiveConnection.Close()
         End Try
 
     End Sub
