@@ -12,7 +12,7 @@ Partial Module mainB
     ''' <summary>
     ''' Creates the Access database file named by IniB.SdrugDB_Sien and its six tables in dependency
     ''' order. The message at the end appears only if every step succeeds. Any exception ends the
-    ''' routine with no message, and the tables appended before the failure stay in the file.
+    ''' routine with the error message shown, and the tables appended before the failure stay in the file.
     ''' </summary>
     Public Sub MAKE_DRUGDATA()
         Dim i As Integer
@@ -451,10 +451,12 @@ Partial Module mainB
             catal.Tables.Append(tbl)
             If tbl Is Nothing = False Then tbl = Nothing
 
-            If catal Is Nothing = False Then catal = Nothing
+            If catal Is Nothing = False Then catal.ActiveConnection.Close() : catal = Nothing
             ' Reached only after all six tables have been appended without an exception.
             MsgBox("医薬品データーベースを作成しました。")
         Catch ex As Exception
+            If catal IsNot Nothing AndAlso catal.ActiveConnection IsNot Nothing Then catal.ActiveConnection.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
