@@ -5,8 +5,8 @@ Imports System.Reflection
 Partial Module mainB
     ''' <summary>
     ''' Creates sougoDB.mdb with four empty tables: SougoDrug, SougoHonbuns, SougoKinkis and
-    ''' SougoTyuis. Exceptions are caught and dropped, so the caller cannot tell success from
-    ''' failure.
+    ''' SougoTyuis. Exceptions are caught and their message is shown to the user, so the caller
+    ''' cannot tell success from failure.
     ''' </summary>
     Public Sub MAKE_SOUGODATA()
         Dim cat As New ADOX.Catalog
@@ -138,15 +138,17 @@ Partial Module mainB
                 End If
             End With
             If Not cat Is Nothing Then
+                cat.ActiveConnection.Close()
                 cat = Nothing
             End If
 
-            ' Shown only after all four tables were appended; on any error the user gets no
-            ' message at all.
+            ' Shown only after all four tables were appended; on any error the user gets the
+            ' error message instead.
             MsgBox("相互作用データーベースを作成しました。")
 
         Catch ex As Exception
-
+            If cat IsNot Nothing AndAlso cat.ActiveConnection IsNot Nothing Then cat.ActiveConnection.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
