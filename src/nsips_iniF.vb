@@ -11,6 +11,7 @@ Dim tyouBCB() As CheckBox       '帳票B発行しない
 Dim tyouCCB() As CheckBox       '帳票C出力しない
 Dim meiCB() As CheckBox       '明細書発行しない
 Dim yobiCB() As CheckBox       '予備しない
+Dim nsipsMT As System.Threading.Mutex    '二重起動チェック用(フォーム表示中は保持)
 
 
 Private Sub nsips_iniF_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -38,6 +39,14 @@ End If
 
 End Sub
 
+Private Sub nsips_iniF_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    If Not nsipsMT Is Nothing Then
+        nsipsMT.ReleaseMutex()
+        nsipsMT.Close()
+        nsipsMT = Nothing
+    End If
+End Sub
+
 Private Sub nsips_iniF_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
             
     '■二重起動をチェック
@@ -56,7 +65,7 @@ Private Sub nsips_iniF_Load(sender As Object, e As System.EventArgs) Handles MyB
             GuideB7.FormZolder()
             Application.Exit()
     Else
-        MT.Close()
+        nsipsMT = MT
     End If
 
     Frm_Center(Me)
