@@ -42,7 +42,7 @@ Public Class oqsCustF
             ' "_" into number and branch, the birth date becomes yyyyMMdd or an empty string when
             ' it is not a date, and only the third character of the qualification code is sent.
             ' The id ends with the digits picked from the phone number followed by a timestamp.
-            SOqs = oqsB.MakeSiquc01reqOQS("", InsuDataB.Sinsu_pres_no(InsuDataB.IpresNo), InsuDataB.Sinsu_pres_kigou(InsuDataB.IpresNo), LeftStrS(InsuDataB.Sinsu_pres_bangou(InsuDataB.IpresNo), "_"), RightStr(InsuDataB.Sinsu_pres_bangou(InsuDataB.IpresNo), "_"), Format(If(IsDate(InsuDataB.Scust_pres_birth(InsuDataB.IpresNo)), Format(CDate(InsuDataB.Scust_pres_birth(InsuDataB.IpresNo)), "yyyyMMdd"), ""), ""), Mid(InsuDataB.Scust_pres_quali(InsuDataB.IpresNo), 3, 1), "TAsiquc" & NumChoice(InsuDataB.Scust_pres_tel(InsuDataB.IpresNo)) & Format(Now, "yyyyMMddhhmmss"), "")
+            SOqs = oqsB.MakeSiquc01reqOQS("", InsuDataB.Sinsu_pres_no(InsuDataB.IpresNo), InsuDataB.Sinsu_pres_kigou(InsuDataB.IpresNo), LeftStrS(InsuDataB.Sinsu_pres_bangou(InsuDataB.IpresNo), "_"), RightStr(InsuDataB.Sinsu_pres_bangou(InsuDataB.IpresNo), "_"), Format(If(IsDate(InsuDataB.Scust_pres_birth(InsuDataB.IpresNo)), Format(CDate(InsuDataB.Scust_pres_birth(InsuDataB.IpresNo)), "yyyyMMdd"), ""), ""), Mid(InsuDataB.Scust_pres_quali(InsuDataB.IpresNo), 3, 1), "TAsiquc" & NumChoice(InsuDataB.Scust_pres_tel(InsuDataB.IpresNo)) & Format(Now, "yyyyMMddHHmmss"), "")
 
             If Len(SOqs) > 0 Then
                 oqsB.FileCheckStartOQS(IniB.Sin_folderOQS)
@@ -418,8 +418,11 @@ Public Class oqsCustF
 
         oqsAccess = OpenNewTyouzaiCON()
         ' The 12-character timestamp handed to OQSCustAdd.
-        Dim HStr As String = Format(Now, "yyMMddhhmmss")
-        If oqsB.OQSCustAdd(oqsAccess, HStr, 0) = False Then Return
+        Dim HStr As String = Format(Now, "yyMMddHHmmss")
+        If oqsB.OQSCustAdd(oqsAccess, HStr, 0) = False Then
+            CloseNewTyouzaiCON(oqsAccess)
+            Return
+        End If
         MsgBox(Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様のデータを登録しました。" & vbCrLf & Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様を患者コンボから選択して入力を進めてください。")
         CloseNewTyouzaiCON(oqsAccess)
         ENABLED_Control_OqsCust(0)
@@ -433,12 +436,16 @@ Public Class oqsCustF
 
         ' The third argument selects the update scope: 1 all, 6 insurance and limit, 7 insurance,
         ' 8 limit, matching the messages.
-        If oqsB.OQSCustUpdate(oqsAccess, 0, 1) = False Then Return
+        If oqsB.OQSCustUpdate(oqsAccess, 0, 1) = False Then
+            CloseNewTyouzaiCON(oqsAccess)
+            Return
+        End If
         MsgBox(Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様のデータを更新しました。")
         ' The patient is reloaded by trimmed name before the stored record and the main display
         ' are refreshed. If the reload fails, neither refresh runs.
         If mainF.CUST_YOMIKOMI(oqsAccess, Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0))) = False Then
             Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            CloseNewTyouzaiCON(oqsAccess)
             Exit Sub
         End If
         InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
@@ -455,10 +462,14 @@ Public Class oqsCustF
 
         oqsAccess = OpenNewTyouzaiCON()
 
-        If oqsB.OQSCustUpdate(oqsAccess, 0, 6) = False Then Return
+        If oqsB.OQSCustUpdate(oqsAccess, 0, 6) = False Then
+            CloseNewTyouzaiCON(oqsAccess)
+            Return
+        End If
         MsgBox(Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様の保険と限度額のデータを更新しました。")
         If mainF.CUST_YOMIKOMI(oqsAccess, Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0))) = False Then
             Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            CloseNewTyouzaiCON(oqsAccess)
             Exit Sub
         End If
         InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
@@ -472,10 +483,14 @@ Public Class oqsCustF
 
         oqsAccess = OpenNewTyouzaiCON()
 
-        If oqsB.OQSCustUpdate(oqsAccess, 0, 7) = False Then Return
+        If oqsB.OQSCustUpdate(oqsAccess, 0, 7) = False Then
+            CloseNewTyouzaiCON(oqsAccess)
+            Return
+        End If
         MsgBox(Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様の保険のデータを更新しました。")
         If mainF.CUST_YOMIKOMI(oqsAccess, Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0))) = False Then
             Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            CloseNewTyouzaiCON(oqsAccess)
             Exit Sub
         End If
         InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
@@ -489,10 +504,14 @@ Public Class oqsCustF
 
         oqsAccess = OpenNewTyouzaiCON()
 
-        If oqsB.OQSCustUpdate(oqsAccess, 0, 8) = False Then Return
+        If oqsB.OQSCustUpdate(oqsAccess, 0, 8) = False Then
+            CloseNewTyouzaiCON(oqsAccess)
+            Return
+        End If
         MsgBox(Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0)) & " 様の限度額のデータを更新しました。")
         If mainF.CUST_YOMIKOMI(oqsAccess, Trim(oqsB.SlevelData(oqsB.DIoqs_kou_val("氏名"), 0))) = False Then
             Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            CloseNewTyouzaiCON(oqsAccess)
             Exit Sub
         End If
         InsuDataB.ReplaceCustPresDataInDa(InsuDataB.IpresNo)
@@ -555,9 +574,9 @@ Public Class oqsCustF
         If oqsB.SlevelData.GetUpperBound(0) < 20 Then
             Exit Sub
         End If
-        ' Unlike the face-recognition read, any positive result status is accepted here, and a
-        ' zero or missing status is ignored without a message.
-        If Val(oqsB.SlevelData(oqsB.DIoqs_kou_val("処理結果状況"), 0)) > 0 Then
+        ' Only result status 1 is accepted here; any other or missing status is ignored without
+        ' a message.
+        If Val(oqsB.SlevelData(oqsB.DIoqs_kou_val("処理結果状況"), 0)) = 1 Then
             ' WriteOQS fills row 0 first, which fires oqsT_TextChanged. The
             ' ENABLED_Control_OqsCust(3) call below then overrides whatever state that handler
             ' set.
