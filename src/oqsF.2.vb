@@ -1,6 +1,8 @@
 Partial Public Class oqsF
     Inherits System.Windows.Forms.Form
 
+    Private oqsMutex As System.Threading.Mutex
+
 #Region "画面作成"
     Private Sub GridSyouOQS(ByVal Icols As Integer, ByVal Irows As Integer, ByVal Izure As Integer)
         '----------------------グリッド更新---
@@ -213,6 +215,9 @@ ErrorHandler:
                                    DBin_outB.SinsuS_no, DBin_outB.SinsuS_kigou, LeftStrS(DBin_outB.SinsuS_bangou, "_"), FullStrLeft(RightStr(DBin_outB.SinsuS_bangou, "_"), "0", 2),
                                    Format(DBin_outB.IinsuS_futan, ""), DBin_outB.SinsuS_koufu, DBin_outB.SinsuS_yuukou)
                     System.Windows.Forms.Application.DoEvents()
+                Else
+                    muDGV.Rows(muDGV.RowCount - 1).DefaultCellStyle.BackColor = RowColorLine
+                    Continue For
                 End If
                 ' Each record is shown as a pair: the response row, then the stored row. So
                 ' RowCount - 2 and RowCount - 1 are the two halves of the current pair. Columns 9
@@ -262,6 +267,11 @@ ErrorHandler:
 #Region "form"
     Private Sub oqsF_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         QualificationPA.SendToBack()
+        If oqsMutex IsNot Nothing Then
+            oqsMutex.ReleaseMutex()
+            oqsMutex.Close()
+            oqsMutex = Nothing
+        End If
     End Sub
     Private Sub oqsF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FormInstance = Me
@@ -272,8 +282,10 @@ ErrorHandler:
             MsgBox("二重起動はできません。")
             Call FormZolder()
             System.Windows.Forms.Application.Exit()
+        Else
+            oqsMutex = C
         End If
-        C.Close()
+        If oqsMutex Is Nothing Then C.Close()
 
         Dim CON As OleDb.OleDbConnection
 
@@ -410,11 +422,15 @@ ErrorHandler:
                     ' passed separately. The birth date goes as yyyyMMdd, and the third character
                     ' of ScustS_quali is sent.
                     wStr = MakeSiquc01reqOQS("", DBin_outB.SinsuS_no, DBin_outB.SinsuS_kigou, LeftStrS(DBin_outB.SinsuS_bangou, "_"), RightStr(DBin_outB.SinsuS_bangou, "_"),
-                            Format(CDate(DBin_outB.ScustS_birth), "yyyyMMdd"), Mid(DBin_outB.ScustS_quali, 3, 1), "TAsiquc" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss"), "2")
+                            Format(CDate(DBin_outB.ScustS_birth), "yyyyMMdd"), Mid(DBin_outB.ScustS_quali, 3, 1), "TAsiquc" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss"), "2")
                 Else
                     treMsg = treMsg & DBin_outB.ScustS_name & "様のデータ読み込みに失敗しました" & vbCrLf
                 End If
                 Call CloseNewTyouzaiCON(CON)
+                If Len(wStr) = 0 Then
+                    If Len(treMsg) > 0 Then MsgBox(treMsg, MsgBoxStyle.OkOnly)
+                    Exit Sub
+                End If
 
                 ' The request file is written as UTF-8 without a byte order mark.
                 Dim enc As New System.Text.UTF8Encoding(False)
@@ -426,6 +442,7 @@ ErrorHandler:
                 End If
                 MsgBox(treMsg, MsgBoxStyle.OkOnly)
             Catch ex As Exception
+                If CON IsNot Nothing AndAlso CON.State = System.Data.ConnectionState.Open Then Call CloseNewTyouzaiCON(CON)
                 MessageBox.Show(ex.ToString())
             End Try
         Finally
