@@ -21,6 +21,7 @@ Partial Public Class oqsF
             End If
             If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSsiimm01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
 
             '----------データをマスタにロード------------
@@ -38,7 +39,7 @@ Partial Public Class oqsF
             oqsB.SxlmData(1, 0) = PrivateB7.C_ken & "4" & Usefle.NumChoice(PrivateB7.C_code)
             ' The timestamp runs to the second, so two clicks in the same second produce the same
             ' ID.
-            oqsB.SxlmData(2, 0) = "TAsiimm" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddhhmmss")
+            oqsB.SxlmData(2, 0) = "TAsiimm" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddHHmmss")
             '------------メイン作成-------------------
             XMLmainA = oqsB.MakeXml(0, oqsB.SxlmMaster.GetUpperBound(1))
             '------------明細作成-------------------
@@ -151,6 +152,7 @@ Partial Public Class oqsF
             End If
             If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSmuquc01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             '----------データをマスタにロード------------
             Erase oqsB.SxlmData
@@ -159,7 +161,7 @@ Partial Public Class oqsF
             oqsB.SxlmData(0, 0) = ""                                             '資格確認共通ヘッダー
             oqsB.SxlmData(1, 0) = Format(Now, "yyyyMMdd")
             oqsB.SxlmData(2, 0) = PrivateB7.C_ken & "4" & Usefle.NumChoice(PrivateB7.C_code)
-            oqsB.SxlmData(3, 0) = "TAmuquc" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddhhmmss")
+            oqsB.SxlmData(3, 0) = "TAmuquc" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddHHmmss")
             ' Only slots from 4 onward are cleared here, after slots 0-3 are set, so the header
             ' build sees empty detail fields.
             For i = 4 To oqsB.SxlmMaster.GetUpperBound(1)
@@ -175,6 +177,7 @@ Partial Public Class oqsF
             Next
             Dim rowIndexA As Integer = 0
             Dim strConnectionA As OleDbConnection = mainB.OpenNewTyouzaiCON()   '追加20161029
+            Try
             ' One connection serves every list item. The text of each item is the customer key
             ' passed to DataCustInOut.
             For ii = 0 To qualLI.Items.Count - 1
@@ -201,7 +204,7 @@ Partial Public Class oqsF
                     oqsB.SxlmData(13, 0) = oqsB.AcquGyoumOQS(oqsB.Soqs12_code, DBin_outB.ScustS_quali.Substring(5, 3))   'XMLコード変換にて"資格取得 - 資格喪失年月日"をYYYMMDDへ変換
                     ' This per-row ID is built from the patient's ScustS_tel rather than C_code.
                     ' Rows built in the same second from the same number share one ID.
-                    oqsB.SxlmData(14, 0) = "TAmuquc" & Usefle.NumChoice(DBin_outB.ScustS_tel) & Format(Now, "yyyyMMddhhmmss")
+                    oqsB.SxlmData(14, 0) = "TAmuquc" & Usefle.NumChoice(DBin_outB.ScustS_tel) & Format(Now, "yyyyMMddHHmmss")
                     oqsB.SxlmData(15, 0) = "2"
                     muquc01C(rowIndexA) = oqsB.MakeXml(4, oqsB.SxlmMaster.GetUpperBound(1))
                     rowIndexA += 1
@@ -210,7 +213,9 @@ Partial Public Class oqsF
                     MutiStrA = MutiStrA & CStr(qualLI.Items(ii)) & "様のデータ読み込みに失敗しました" & vbCrLf
                 End If
             Next
+            Finally
             mainB.CloseNewTyouzaiCON(strConnectionA)
+            End Try
             ''-------------------接続解除ここまで
             Dim CSVdatasA As New System.Text.StringBuilder
             For i = 0 To muquc01C.GetUpperBound(0)
@@ -298,6 +303,7 @@ Partial Public Class oqsF
             End If
             If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSmuquc02req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
 
             '----------データをマスタにロード------------
@@ -324,9 +330,10 @@ Partial Public Class oqsF
             For Each inputA In lineA
                 If InStr(inputA, "_") > 0 Then Exit For
             Next
-            ' The prompt is prefilled with the saved number, and whatever the user confirms goes
-            ' into slot 3 as it is.
+            ' The prompt is prefilled with the saved number. An empty answer or Cancel ends the
+            ' click; any other answer goes into slot 3 as it is.
             oqsB.SxlmData(3, 0) = InputBox("受付番号を入力してください。", "受付番号", inputA)    '追加20160108
+            If oqsB.SxlmData(3, 0) = "" Then Exit Sub
             XMLdataA = oqsB.MakeXml(3, oqsB.SxlmMaster.GetUpperBound(1))
             ''-------------------接続解除ここまで
             '''-----------メインがXMLの場合、追記する場合---------------------------------------------------------------------------
@@ -416,6 +423,7 @@ Partial Public Class oqsF
             End If
             If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSmuimm01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             '----------データをマスタにロード------------
             Erase oqsB.SxlmData
@@ -427,7 +435,7 @@ Partial Public Class oqsF
             '共通部分
             oqsB.SxlmData(0, 0) = ""    '資格確認共通ヘッダー
             oqsB.SxlmData(1, 0) = PrivateB7.C_ken & "4" & Usefle.NumChoice(PrivateB7.C_code)
-            oqsB.SxlmData(2, 0) = "TAmuimm" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddhhmmss")
+            oqsB.SxlmData(2, 0) = "TAmuimm" & Usefle.NumChoice(PrivateB7.C_code) & Format(Now, "yyyyMMddHHmmss")
             '------------メイン作成-------------------
             XMLmainA = oqsB.MakeXml(0, oqsB.SxlmMaster.GetUpperBound(1))
             '------------明細作成-------------------
