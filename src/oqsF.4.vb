@@ -415,10 +415,11 @@ Partial Public Class oqsF
                 Dim MyDgv As System.Windows.Forms.DataGridView = muDGV
                 Dim con As OleDb.OleDbConnection = mainB.OpenNewTyouzaiCON()
                 Dim cmd As New OleDb.OleDbCommand
-                Dim dr As OleDb.OleDbDataReader
+                Dim dr As OleDb.OleDbDataReader = Nothing
                 Dim Sctl As Integer
                 Dim Id As Integer = 0
                 cmd.Connection = con
+                Try
                 ' OleDb binds the ? markers by position, not by name, so the AddWithValue calls
                 ' below must stay in the same order as the columns in VALUES.
                 cmd.CommandText = "INSERT INTO insurances (IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_syokumu,IN_koufu_date,IN_yuukou_date,IN_recerve) VALUES (?,?,?,?,'',?,?,'')"
@@ -457,10 +458,17 @@ Partial Public Class oqsF
                 cmd.CommandText = "UPDATE insu_custs SET IN_ID=" & Id & " WHERE IC_custTelID=?"
                 cmd.Parameters.AddWithValue("@IC_custTelID", Format(muDGV(1, Icurrent_row).Value, ""))
                 Sctl = cmd.ExecuteNonQuery() 'データベースの上書き
-                If cmd IsNot Nothing Then
-                    cmd.Dispose()
-                End If
-                CloseNewTyouzaiCON(con)
+                Catch ex As Exception
+                    MessageBox.Show(ex.ToString)
+                Finally
+                    If dr IsNot Nothing AndAlso dr.IsClosed = False Then
+                        dr.Close()
+                    End If
+                    If cmd IsNot Nothing Then
+                        cmd.Dispose()
+                    End If
+                    CloseNewTyouzaiCON(con)
+                End Try
                 MyDgv = Nothing
             End If
         End If
