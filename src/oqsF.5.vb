@@ -10,10 +10,10 @@ Partial Public Class oqsF
 
         Dim STmake_out As String = ""
         Dim STerr As String = ""
+        Dim readCON As System.Data.OleDb.OleDbConnection = Nothing
 
         Try
 
-            Dim readCON As System.Data.OleDb.OleDbConnection
             readCON = OpenNewTyouzaiCON()
             If DataCustInOut(readCON, "", cust_oqs_nameCO0.Text, VB.Format(Now, "yyyy/MM/dd"), 2) = True Then
 
@@ -22,7 +22,7 @@ Partial Public Class oqsF
                 SinsuS_kigou, _
                 LeftStrS(SinsuS_bangou, "_"), _
                 RightStr(SinsuS_bangou, "_"), _
-                "TAyzk01req" & NumChoice(C_code) & VB.Format(Now, "yyyyMMddhhmmss"), _
+                "TAyzk01req" & NumChoice(C_code) & VB.Format(Now, "yyyyMMddHHmmss"), _
                 VB.Format(oqsFrontDTP.Value, "yyyyMM"), _
                 VB.Format(oqsBackDTP.Value, "yyyyMM"), _
                 "", "2", "1", "")
@@ -32,7 +32,11 @@ Partial Public Class oqsF
 
             End If
             CloseNewTyouzaiCON(readCON)
-
+            readCON = Nothing
+            If Len(STerr) > 0 Then
+                MsgBox(STerr)
+                Exit Sub
+            End If
 
             Dim enc As System.Text.Encoding = New UTF8Encoding(False)
             My.Computer.FileSystem.WriteAllText(IniB.Sout_folderOQS & "\YZKsiquc01req_" & Format(Now, "yyyyMMdd") & ContinueNoOQS("YZKsiquc01reqNo.dat") & ".xml", STmake_out, False, enc)
@@ -48,7 +52,7 @@ Partial Public Class oqsF
             MessageBox.Show(ex.ToString)
 
         Finally
-
+            If readCON IsNot Nothing Then CloseNewTyouzaiCON(readCON)
         End Try
     End Sub
 
@@ -56,10 +60,10 @@ Partial Public Class oqsF
 
         Dim STmake_out As String = ""
         Dim STerr As String = ""
+        Dim readCON As System.Data.OleDb.OleDbConnection = Nothing
 
         Try
 
-            Dim readCON As System.Data.OleDb.OleDbConnection
             readCON = OpenNewTyouzaiCON()
             If DataCustInOut(readCON, "", cust_oqs_nameCO0.Text, VB.Format(Now, "yyyy/MM/dd"), 2) = True Then
 
@@ -68,7 +72,7 @@ Partial Public Class oqsF
                 SinsuS_kigou, _
                 LeftStrS(SinsuS_bangou, "_"), _
                 RightStr(SinsuS_bangou, "_"), _
-                "TAtkk01req" & NumChoice(C_code) & VB.Format(Now, "yyyyMMddhhmmss"), _
+                "TAtkk01req" & NumChoice(C_code) & VB.Format(Now, "yyyyMMddHHmmss"), _
                 "2", "")
 
 
@@ -77,7 +81,11 @@ Partial Public Class oqsF
 
             End If
             CloseNewTyouzaiCON(readCON)
-
+            readCON = Nothing
+            If Len(STerr) > 0 Then
+                MsgBox(STerr)
+                Exit Sub
+            End If
 
             Dim enc As System.Text.Encoding = New UTF8Encoding(False)
             My.Computer.FileSystem.WriteAllText(IniB.Sout_folderOQS & "\TKKsiquc01req_" & Format(Now, "yyyyMMdd") & ContinueNoOQS("TKKsiquc01reqNo.dat") & ".xml", STmake_out, False, enc)
@@ -93,7 +101,7 @@ Partial Public Class oqsF
             MessageBox.Show(ex.ToString)
 
         Finally
-
+            If readCON IsNot Nothing Then CloseNewTyouzaiCON(readCON)
         End Try
 
     End Sub
