@@ -5,6 +5,8 @@ Imports System.Data.OleDb
 
 Public Class pictureF
 
+    Private Centred As Boolean = False
+
     Private Sub picture_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Call PaperShow()
@@ -38,13 +40,15 @@ Public Class pictureF
         Dim Data As String
         Dim CodSize As Single
 
-        e.Graphics.PageUnit = GraphicsUnit.Millimeter
+        Try
+            e.Graphics.PageUnit = GraphicsUnit.Millimeter
 
-        Data = JAHISTC_OUT(NewRecipeCON, NewDrugCON, 2, 1)
-        CodSize = QRcood_PrintPic(e, Data, 0, 0, 1)
-
-        Call CloseNewTyouzaiCON(NewRecipeCON)
-        Call CloseNewDrugCON(NewDrugCON)
+            Data = JAHISTC_OUT(NewRecipeCON, NewDrugCON, 2, 1)
+            CodSize = QRcood_PrintPic(e, Data, 0, 0, 1)
+        Finally
+            Call CloseNewTyouzaiCON(NewRecipeCON)
+            Call CloseNewDrugCON(NewDrugCON)
+        End Try
 
         variousP.Width = CInt(CodSize + 12)
         variousP.Height = CInt(CodSize + 12)
@@ -52,9 +56,12 @@ Public Class pictureF
         Me.Width = variousP.Width + 24
         Me.Height = variousP.Height + 24 + SystemInformation.CaptionHeight
 
-        ' Centres on the primary screen, whichever monitor the window is on.
-        Me.Top = CInt((Screen.PrimaryScreen.Bounds.Height - Me.Height) / 2)
-        Me.Left = CInt((Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2)
+        ' Centres once on the primary screen, whichever monitor the window is on.
+        If Not Centred Then
+            Me.Top = CInt((Screen.PrimaryScreen.Bounds.Height - Me.Height) / 2)
+            Me.Left = CInt((Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2)
+            Centred = True
+        End If
 
     End Sub
 
