@@ -31,6 +31,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiPIR07req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         ' SxlmData gets one row per master field, column 0 only. Every row starts as "" so fields
@@ -176,6 +177,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiPIR09req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         SxlmData = Nothing
@@ -259,6 +261,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiPIR10req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         SxlmData = Nothing
@@ -339,6 +342,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiPIR11req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         SxlmData = Nothing
@@ -420,6 +424,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiPIR13req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         SxlmData = Nothing
@@ -507,6 +512,7 @@ Partial Public Class epsF
 
         If ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM01req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         SxlmData = Nothing

@@ -142,6 +142,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM03req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
@@ -281,6 +282,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM07req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
@@ -383,6 +385,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM08req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
@@ -478,6 +481,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM09req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
@@ -578,6 +582,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM10req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定
@@ -674,6 +679,7 @@ Partial Public Class epsF
         End If
         If oqsB.ReadXmlMasterXml(mainB.SinfoDir & "\Prescription\EPSsiDIM12req.dat") = False Then
             MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+            Exit Sub
         End If
 
         'SXLMデータの設定

@@ -1310,6 +1310,7 @@ L0:
         Else
             If ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSsiquc01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Function
             End If
 
 
@@ -1370,6 +1371,7 @@ L0:
         Else
             If ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\YZKsiquc01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Function
             End If
 
 
@@ -1421,6 +1423,7 @@ L0:
         Else
             If ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\TKKsiquc01req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Function
             End If
 
 
@@ -1467,6 +1470,7 @@ L0:
 
             If ReadXmlMasterXml(mainB.SinfoDir & "\Qualifications\OQSsiquc01res.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             If ReadXml(SfileData, 0) = False Then
                 MsgBox("XMLの復元に失敗しました。")

@@ -19,9 +19,10 @@ Partial Public Class oqsF
                 Exit Sub
             End If
 
-            ' A failed master read only shows a message; the request is still built and written.
+            ' A failed master read shows a message and ends the handler, so no request is written.
             If ReadXmlMasterXml(SinfoDir & "\Qualifications\OQSmuimm02req.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             SxlmData = Nothing
             ' One column with one row per master entry; every entry is reset to an empty string so
@@ -336,10 +337,11 @@ Partial Public Class oqsF
             End If
             enc = New System.Text.UTF8Encoding(False)
             sr_allText = My.Computer.FileSystem.ReadAllText(Src, enc)
-            ' As in the request handler, a failed master or XML read only shows a message and the
-            ' grid fill, backup and delete still run.
+            ' A failed master read ends the handler and keeps the file. A failed XML read only shows
+            ' a message, and the grid fill, backup and delete still run.
             If ReadXmlMasterXml(SinfoDir & "\Qualifications\YZKsiquc01res.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             If ReadXml(sr_allText, 1) = False Then
                 MsgBox("XMLの復元に失敗しました。")
@@ -379,6 +381,7 @@ Partial Public Class oqsF
             sr_allText = My.Computer.FileSystem.ReadAllText(Src, enc)
             If ReadXmlMasterXml(SinfoDir & "\Qualifications\TKKsiquc01res.dat") = False Then
                 MsgBox("XMLマスターファイルの読み込みに失敗しました。")
+                Exit Sub
             End If
             If ReadXml(sr_allText, 0) = False Then
                 MsgBox("XMLの復元に失敗しました。")
