@@ -46,7 +46,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir07_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir07_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         ' The header XML is built here from the rows set so far (0 to 2), so those rows must be
         ' filled before this call. The body rows from 3 onward are filled afterwards and go into a
         ' separate MakeXml call.
@@ -190,7 +190,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir09_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir09_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 
@@ -274,7 +274,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir10_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir10_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 
@@ -355,7 +355,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir11_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir11_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 
@@ -437,7 +437,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TApir13_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TApir13_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 
@@ -541,7 +541,7 @@ Partial Public Class epsF
         'ヘッダーデータの設定
         SxlmData(0, 0) = "" '機能番号
         SxlmData(1, 0) = C_ken & "4" & NumChoice(C_code) '処理相手コード
-        SxlmData(2, 0) = "TAdim01_" & NumChoice(C_code) & Format(Now, "yyyyMMddhhmmss") '電文問い合わせ番号
+        SxlmData(2, 0) = "TAdim01_" & NumChoice(C_code) & Format(Now, "yyyyMMddHHmmss") '電文問い合わせ番号
         data4 = MakeXml(0, SxlmMaster.GetUpperBound(1))
         d2 = 0
 

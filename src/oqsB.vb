@@ -1716,8 +1716,8 @@ L0:
     Public Sub CustTextOQS(ByVal Inum As Integer, ByVal Iflug As Integer)
 
         If Iflug = 1 Then
-            ' "hh" is the 12-hour clock, so the hour part runs from 01 to 12.
-            CustDataF.cust_telT.Text = Format(Now, "yyMMddhhmmss")
+            ' "HH" is the 24-hour clock, so the hour part runs from 00 to 23.
+            CustDataF.cust_telT.Text = Format(Now, "yyMMddHHmmss")
             CustDataF.cust_nameT.Text = SlevelData(DIoqs_kou_val("氏名"), Inum)
             CustDataF.cust_furiganaT.Text = SlevelData(DIoqs_kou_val("氏名カナ"), Inum)
             CustDataF.cust_birthT.Text = DateChangeNum(SlevelData(DIoqs_kou_val("生年月日"), Inum))
