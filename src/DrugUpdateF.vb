@@ -14,6 +14,7 @@ Public Class DrugUpdateF
     Dim Sdbfilename As String
     Dim IdownFlug As Integer
     Dim Skekka As String
+    Dim appMutex As Mutex
 
     Dim downloadClient As System.Net.WebClient = Nothing
 
@@ -31,6 +32,11 @@ Public Class DrugUpdateF
         Call GuideRelationBackGu("DataMaintenanceDrugUpdate", "", "")
 
         e.Cancel = Cancel
+        If e.Cancel = False AndAlso appMutex IsNot Nothing Then
+            appMutex.ReleaseMutex()
+            appMutex.Close()
+            appMutex = Nothing
+        End If
     End Sub
 
     Private Sub DrugUpdateF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -43,8 +49,10 @@ Public Class DrugUpdateF
             MsgBox("二重起動はできません。")
             Call FormZolder()
             Application.Exit()
+            mutex.Close()
+        Else
+            appMutex = mutex
         End If
-        mutex.Close()
 
         Call Frm_Center(Me)     'フォームの中央移動'
 

@@ -44,12 +44,18 @@ Public Class labelF
     ''' Indexed by column, then row. SheetShow rebuilds it.
     ''' </summary>
     Dim OBlabelL(,) As Label
+    Dim appMutex As System.Threading.Mutex
 
     Private Sub labelF_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         GuideB7.GuideIndicateGu("PrDiInLa2", 1)
     End Sub
 
     Private Sub labelF_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If appMutex IsNot Nothing Then
+            appMutex.ReleaseMutex()
+            appMutex.Close()
+            appMutex = Nothing
+        End If
         '終了処理
         Dim fore_color As String = ""
         ' The state line is "ST,font,size,bold,colour,orientation,". Load reads fields 1 to 5 in
@@ -72,8 +78,10 @@ Public Class labelF
             MsgBox("二重起動はできません。")
             GuideB7.FormZolder()
             System.Windows.Forms.Application.Exit()
+            mutex.Close()
+        Else
+            appMutex = mutex
         End If
-        mutex.Close()
 
         ts_print_turnCO.Items.Add("縦向き印刷")
         ts_print_turnCO.Items.Add("横向き印刷")
