@@ -69,6 +69,10 @@ Public Class DatabaseTests
         Assert.Contains("DrugDatas", Sql.Rows(Sdir & "/drug.mdb", "SELECT name FROM sqlite_master WHERE type='table'"))
         Assert.NotEmpty(Sql.Rows(Sdir & "/youhou.mdb", "SELECT name FROM sqlite_master WHERE name='naifukus'"))
         Assert.True(File.Exists(Sdir & "/sougoDB.mdb"))
+        ' A file already there is left as it is, and the user is told.
+        Dialogs.Answer("OK")
+        mainB.MakePrepareDbMain(Sdir & "\prepare.mdb")
+        Assert.StartsWith("調剤データーベースの作成に失敗しました。", Dialogs.Shown.Single())
         ' The relations hold: a drug row needs its RP, and deleting the RP deletes its drugs.
         Dim Sold As String = OldPrepare()
         Assert.ThrowsAny(Of Exception)(Sub() Sql.Exec(Sold, "INSERT INTO drug_regis (CR_ID,D_ID,DR_yakka,DR_kosuu,DR_futan) VALUES (999,'x',1,1,'0')"))

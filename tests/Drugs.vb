@@ -179,10 +179,12 @@ Public Class DrugsTests
 
     ' Pending general-name files found at load: only codes ending in ZZZ are taken (flag 3 updates,
     ' a known name under a new code changes ID); a general name the file no longer lists is
-    ' abolished with today's date, and an exception it no longer lists is hidden.
+    ' abolished with today's date, one abolished before keeps its date, and an exception it no
+    ' longer lists is hidden.
     <Fact>
     Public Sub PendingGeneralUpdateTakesOnlyZZZCodesAndDatesAbolitions()
         Sql.Exec(Sdb, "INSERT INTO DrugGenerals (G_ID,G_name,G_Lowyakka,G_Flug) VALUES ('2149039F1ZZZ','【般】テスト錠10',0,0),('2171014F1ZZZ','【般】コード変更錠',0,0)",
+                 "INSERT INTO DrugGenerals (G_ID,G_name,G_Lowyakka,G_Flug,G_haisiDate) VALUES ('3999009F1ZZZ','【般】廃止済錠',0,0,'20200101')",
                  "INSERT INTO ExceptionGenerals (EG_generalCode,EG_kizyunCode,EG_hyouzi) VALUES ('1149019F1ZZZ','1149019F1010','1')")
         File.Copy(Path.Combine(Ssite, Supd & "Update_general.dat"), Stemp & "Update_general.dat")
         File.Copy(Path.Combine(Ssite, Supd & "Update_exception.dat"), Stemp & "Update_exception.dat")
@@ -191,12 +193,13 @@ Public Class DrugsTests
         Assert.StartsWith("一般名データ更新用ファイルが存在すします。", Dialogs.Shown(0))
         Dim frm As DrugUpdateF = Application.OpenForms.OfType(Of DrugUpdateF).Single()
         frm.kousinB.PerformClick()
-        Assert.Equal({"1149019F1ZZZ|【般】ロキソプロフェンNa錠60mg|0|" & Format(Now, "yyyyMMdd"), "2149039F1ZZZ|【般】テスト錠10mg|3|", "2171014F2ZZZ|【般】コード変更錠|4|", "6132001M1ZZZ|【般】新一般名カプセル|2|"},
+        Assert.Equal({"1149019F1ZZZ|【般】ロキソプロフェンNa錠60mg|0|" & Format(Now, "yyyyMMdd"), "2149039F1ZZZ|【般】テスト錠10mg|3|", "2171014F2ZZZ|【般】コード変更錠|4|", "3999009F1ZZZ|【般】廃止済錠|0|20200101", "6132001M1ZZZ|【般】新一般名カプセル|2|"},
                      Sql.Rows(Sdb, "SELECT G_ID,G_name,G_Flug,G_haisiDate FROM DrugGenerals ORDER BY G_ID"))
         Assert.Equal("1149019F1010|", Q("SELECT EG_kizyunCode,EG_hyouzi FROM ExceptionGenerals WHERE EG_generalCode='1149019F1ZZZ'"))
         Assert.Equal("", Q("SELECT EG_ID FROM ExceptionGenerals WHERE EG_kizyunCode='1149019C1020'"))
         Assert.Contains("0 廃止 　1149019F1ZZZ 【般】ロキソプロフェンNa錠60mg", Log(frm))
         Assert.Contains("4 ID変更　 　2171014F2ZZZ 【般】コード変更錠", Log(frm))
+        Assert.DoesNotContain("3999009F1ZZZ", Log(frm))
     End Sub
 
     ' The English texts go into the drug database, the English dosage words into the dosage database.

@@ -124,6 +124,19 @@ Public Class InteractionTests
         Assert.Equal({"痙攣を起こすおそれがある。", "GABA受容体阻害作用が増強される。"}, {f.syouzyouT0.Text, f.sayouT0.Text})
     End Sub
 
+    ' Above grade 3 a drug with no partners says so, and picking that line shows no partner's text.
+    <Fact>
+    Public Sub DrugListWithoutPartnersSaysSo()
+        mainB.Igrade = 4
+        IniB.IsougoKind = 0
+        frm.cons_drugCO0.Text = "ムコスタ錠100mg"
+        frm.sougoDrugM.PerformClick()
+        Dim f As DX_sougoF = Application.OpenForms.OfType(Of DX_sougoF)().Single()
+        Assert.Equal({"該当する医薬品はありませんでした。"}, f.kinkiLI.Items.Cast(Of Object)().Select(Function(o) f.kinkiLI.GetItemText(o)))
+        f.kinkiLI.SelectedIndex = 0
+        Assert.Equal("", f.hitT0.Text & f.syouzyouT0.Text)
+    End Sub
+
     ' The history window: the dispensings of the past year, newest first, up to IsougoCheckSuu
     ' dates (today's prescription is the first); the current drugs are not added twice, also when
     ' the drugs have no D_picture and their D_kizyunCode is checked.

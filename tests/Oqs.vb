@@ -304,6 +304,27 @@ Public Class OqsTests
         D.Close()
     End Sub
 
+    ' A reply whose result status is an error (2), read from oqsCustF's in list, fills nothing and
+    ' leaves adding and updating off.
+    <Fact>
+    Public Sub ErrorReplyReadFromTheInListIsNotTakenIn()
+        frm.cons_custCO0.Text = "山田花子"
+        Raise(frm.cons_custCO0, "KeyPress", New KeyPressEventArgs(ChrW(13)))
+        Dim Sname As String = "OQSsiquc01res_" & Sday & "0009.xml", Bfilled As Boolean = True
+        Drive(AddressOf frm.oqsCustM.PerformClick,
+            Sub(F)
+                Dim C As oqsCustF = F
+                Put(Sin & "/" & Sname, Qual(Hanako).Replace("<ProcessingResultStatus>1<", "<ProcessingResultStatus>2<"))
+                C.oqsReadB.PerformClick()
+                C.inLI.SelectedItem = Sname
+                Raise(C.inLI, "Click", EventArgs.Empty)
+                C.inReadB.PerformClick()
+                Bfilled = C.oqsT(3).Text <> "" OrElse C.oqsAddB.Enabled OrElse C.oqsUpdateAllB.Enabled
+                C.Close()
+            End Sub)
+        Assert.False(Bfilled)
+    End Sub
+
     ' OQSCustSyori's six searches, strictest first. For search K the candidate agrees with the reply
     ' only in what search K asks, and another patient shares only the birth date: searches 0-4 find
     ' the candidate alone (oqsCustF to update), search 5 both (the candidate list), and a reply of
