@@ -1,4 +1,4 @@
-' Issue 7: the drug master's jobs, run from mainF's menu: DrugImportF (new-drug import from the web
+' The drug master's jobs, run from mainF's menu: DrugImportF (new-drug import from the web
 ' or the editor, price changes) and DrugUpdateF (drug, general-name and English updates), against
 ' the update-site stand-in (stubs/UpdateSiteServer) serving the files made here under sites/<host>/,
 ' on the drug database of the shared TestDb, made afresh for each test.
@@ -71,7 +71,7 @@ Public Class DrugsTests
         Assert.Equal("TADR,620000301,1,033,0,,5,読込錠," & vbLf & "TADR,620000302,1,033,0,,6,読込散,", Log(frm))
     End Sub
 
-    ' The old format (TADR), its INSERT mended: each column gets its value; a known code is skipped.
+    ' The old format (TADR): each column gets its value; a known code is skipped.
     <Fact>
     Public Sub ManualImportInsertsTheEditorsOldFormatRecords()
         Dim frm As DrugImportF = OpenImport()

@@ -1,4 +1,4 @@
-' Issue 11: electronic prescriptions from mainF's menu (epsF, epsB). Requests go to the out folder
+' Electronic prescriptions from mainF's menu (epsF, epsB). Requests go to the out folder
 ' as files and replies, made here, come from the in folder (data: TestDb; the patient 山田花子).
 Public Class EpsTests
     Implements IDisposable

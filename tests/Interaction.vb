@@ -1,4 +1,4 @@
-' Issue 8: the interaction check of the current prescription and the list of one drug's partners,
+' The interaction check of the current prescription and the list of one drug's partners,
 ' from mainF's menu through VDbasB and DX_sougoF, on TestDb's patients plus an interaction database
 ' (sougoDB.mdb by MAKE_SOUGODATA) and the CSV files made from the same rows:
 '  ロキソプロフェン (1149019F1) × エノキサシン (6241006F1) 併用禁忌 (1); × ジクロフェナク

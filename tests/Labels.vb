@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Reflection
 
-' Label printing (issue 12): labelF and DX_yakutaiF opened from mainF's menu. Prints go through a
+' Label printing: labelF and DX_yakutaiF opened from mainF's menu. Prints go through a
 ' PreviewPrintController on mainB.PrinDocu; under Mono even a preview needs an installed printer
 ' (cups with printer-driver-cups-pdf). The preview pages are 96 pixels to the inch.
 Public Class LabelsTests
@@ -119,7 +119,7 @@ Public Class LabelsTests
         Assert.Equal("横向き印刷", f.ts_print_turnCO.Text)
     End Sub
 
-    ' Typing a layout redraws the grid once every box is valid (the mended test); choosing a saved
+    ' Typing a layout redraws the grid once every box is valid; choosing a saved
     ' one over another loads all of it; Form.dat is read back in the encoding it was written in.
     <Fact>
     Public Sub TypedSheetLayoutRedrawsIsSavedChosenAndDeleted()

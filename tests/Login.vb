@@ -1,4 +1,4 @@
-' Recorder login (issue 14): mainF's 記録者ログイン opens PassWordF; a successful login writes
+' Recorder login: mainF's 記録者ログイン opens PassWordF; a successful login writes
 ' its line to the year's access log (RekiAccessLog mode 1), and mode 2 reads the log back.
 Public Class LoginTests
     ' Two recorders, the first with a password; nobody logged in; this year's log removed.

@@ -1,4 +1,4 @@
-' Issue 10: the online qualification jobs (oqsF, oqsCustF, oqsB) from mainF's menu, on the patients
+' The online qualification jobs (oqsF, oqsCustF, oqsB) from mainF's menu, on the patients
 ' of TestDb and on reply files made here, and the rules they rest on. The gateway's folders are
 ' temp folders; its replies are written by hand below.
 Public Class OqsTests

@@ -1,4 +1,4 @@
-' Issue 6: choosing a patient on the main window, and the rules by which DBin_outB and InsuDataB
+' Choosing a patient on the main window, and the rules by which DBin_outB and InsuDataB
 ' read the patient, the insurance and the latest prescription into a slot (data: TestDb).
 Public Class PatientTests
     Implements IDisposable

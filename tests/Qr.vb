@@ -1,4 +1,4 @@
-' Issue 13: the current prescription's QR code (mainF → pictureF), the JAHIS records it encodes
+' The current prescription's QR code (mainF → pictureF), the JAHIS records it encodes
 ' (FileOutB.JAHISTC_OUT), and the dispensing document DIM01 sends (FileOutB.DispensingDocument_OUT).
 ' Data: TestDb.
 Public Class QrTests
