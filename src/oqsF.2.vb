@@ -282,10 +282,10 @@ ErrorHandler:
             MsgBox("二重起動はできません。")
             Call FormZolder()
             System.Windows.Forms.Application.Exit()
+            C.Close()
         Else
             oqsMutex = C
         End If
-        If oqsMutex Is Nothing Then C.Close()
 
         Dim CON As OleDb.OleDbConnection
 
