@@ -81,6 +81,8 @@ Friend Class PassWordF
     End Sub
 
     Private Sub okC_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles okB.Click
+        ' Nobody is logged in and no recorder is chosen: Ireki_entry_No still holds an earlier choice.
+        If Len(Sreki_entry_log) = 0 And tyou_writeCO.SelectedIndex < 0 Then Exit Sub
         If Bpass = True Then
             If TyouOk() = True Then Exit Sub
         Else

@@ -99,14 +99,17 @@ Public Class LoginTests
     <Fact>
     Public Sub WrongPasswordSaysSoAndKeepsTheFormOpen()
         Dim Sfile As String = Fresh("yamada01")
-        Dim Smsg As String = "", Bopen As Boolean, Stext As String = Nothing
+        Dim Smsg As String = "", Bopen As Boolean, Stext As String = Nothing, ex As Exception = Nothing
         OpenLogin(Sub(frm)
+                      ' OK with no recorder chosen does nothing.
+                      ex = Record.Exception(Sub() frm.okB.PerformClick())
                       Pick(frm, 0)
                       frm.tyou_passT.Text = "yamada02"
                       Smsg = MsgOf(Sub() frm.okB.PerformClick())
                       Bopen = frm.Visible : Stext = frm.tyou_passT.Text
                       frm.cancelB.PerformClick()
                   End Sub)
+        Assert.Null(ex)
         Assert.Equal("パスワードが異なります。", Smsg)
         Assert.True(Bopen)
         Assert.Equal("", Stext)
