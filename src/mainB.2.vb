@@ -46,9 +46,9 @@ Partial Module mainB
         iMaxCount = 0
         iCount = 0
         bRetB = False
-        ' UICancelOption.DoNothing means a cancelled copy raises no error. With AllDialogs, the
-        ' user is asked before an existing dummyRekiDB.mdb is replaced. If they decline, the
-        ' earlier copy stays and is what gets read below.
+        ' UICancelOption.DoNothing means a cancelled copy raises no error. A dummyRekiDB.mdb left
+        ' by an earlier copy is deleted first, so it is never read in place of Soldname.
+        If My.Computer.FileSystem.FileExists(SinfoDir & "\TaData\Temporary\dummyRekiDB.mdb") Then My.Computer.FileSystem.DeleteFile(SinfoDir & "\TaData\Temporary\dummyRekiDB.mdb")
         My.Computer.FileSystem.CopyFile _
                     (Soldname, SinfoDir & "\TaData\Temporary\dummyRekiDB.mdb" _
                     , FileIO.UIOption.AllDialogs, FileIO.UICancelOption.DoNothing)
@@ -202,7 +202,8 @@ Partial Module mainB
         iCount = 0
         bRetB = False
         ' This temp file name differs from the one in CopyDbYakureki, so the two copies do not
-        ' overwrite each other. The cancel and overwrite-prompt behaviour is the same as there.
+        ' overwrite each other. As there, a copy left by an earlier run is deleted first.
+        If My.Computer.FileSystem.FileExists(SinfoDir & "\TaData\Temporary\dummyYouhouDB.mdb") Then My.Computer.FileSystem.DeleteFile(SinfoDir & "\TaData\Temporary\dummyYouhouDB.mdb")
         My.Computer.FileSystem.CopyFile _
                     (Soldname, SinfoDir & "\TaData\Temporary\dummyYouhouDB.mdb" _
                     , FileIO.UIOption.AllDialogs, FileIO.UICancelOption.DoNothing)

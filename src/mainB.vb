@@ -54,9 +54,11 @@ Partial Module mainB
         CopyDbMain = False
 
 
-        ' Every read, and the CO_lo_pub rewrite below, runs against this temporary copy. With
+        ' Every read, and the CO_lo_pub rewrite below, runs against this temporary copy. A copy
+        ' left by an earlier import is deleted first, so it is never read in place of Soldname. With
         ' UICancelOption.DoNothing, cancelling the copy dialog raises no exception, so the
         ' FileExists check below decides whether the source connection opens.
+        If My.Computer.FileSystem.FileExists(SinfoDir & "\TaData\Temporary\dummyTyouDB.mdb") Then My.Computer.FileSystem.DeleteFile(SinfoDir & "\TaData\Temporary\dummyTyouDB.mdb")
         My.Computer.FileSystem.CopyFile(Soldname,
                                 SinfoDir & "\TaData\Temporary\dummyTyouDB.mdb",
                             Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
@@ -547,7 +549,7 @@ Partial Module mainB
                 VCnt_ins += 1
             End If
 
-            progressF.indicateP.Left = 0 - progressF.baseP.Width + (progressF.baseP.Width * VCnt_ins / VCnt_cus)
+            If VCnt_cus > 0 Then progressF.indicateP.Left = 0 - progressF.baseP.Width + (progressF.baseP.Width * VCnt_ins / VCnt_cus)
         Loop
 
         If objR1.IsClosed = False Then   'DataReaderを閉じる
@@ -622,7 +624,7 @@ Partial Module mainB
                 VCnt_ins += 1
             End If
 
-            progressF.indicateP.Left = 0 - progressF.baseP.Width + (progressF.baseP.Width * VCnt_ins / VCnt_cus)  'プログレスバーの作成
+            If VCnt_cus > 0 Then progressF.indicateP.Left = 0 - progressF.baseP.Width + (progressF.baseP.Width * VCnt_ins / VCnt_cus)  'プログレスバーの作成
         Loop
         If objR1.IsClosed = False Then                                                                          'DataReaderを閉じる
             objR1.Close()

@@ -93,6 +93,14 @@ Public Class DatabaseTests
         Assert.Equal({"2"}, Sql.Rows(Snew, "SELECT COUNT(*) FROM cons_regis, DHDs WHERE CR_dhdID = DHD_ID AND DO_kID = 'D001'"))
         Assert.Equal({"610000001", "610000002"}, Sql.Rows(Snew, "SELECT D_ID FROM drug_regis ORDER BY D_ID"))
         Assert.Equal({"2"}, Sql.Rows(Snew, "SELECT COUNT(*) FROM recepts"))
+        ' An older source with no hospitals or doctors left (no relation kept them) imports into
+        ' a database that holds them.
+        Sql.Exec(Sold, "PRAGMA foreign_keys=OFF", "DELETE FROM hospitals", "DELETE FROM doctors")
+        Dialogs.Answer("OK", "No")
+        mainB.MakePrepareDbMain(Sdir & "\held.mdb")
+        Sql.Exec(Sdir & "/held.mdb", "INSERT INTO hospitals (HO_telID,HO_medical,HO_flugs) VALUES ('0399990000','テスト病院',0)", "INSERT INTO doctors (DO_doctID,DO_name,DO_furigana,DO_flugs) VALUES ('D001','医師一郎','ｲｼ',0)")
+        Assert.True(mainB.CopyDbMain(Sold, Sdir & "\held.mdb"))
+        Assert.Equal({"CO1", "CO2"}, Sql.Rows(Sdir & "/held.mdb", "SELECT CO_ID FROM considerations ORDER BY CO_ID"))
     End Sub
 
     <Fact>
