@@ -416,16 +416,16 @@ EXTGIRI:
         ' バイト列に変換
         Dim data As Byte() = Encoding.UTF8.GetBytes(message)
         ' ハッシュ値を計算する
-        Dim sha1 As New SHA1Managed()
-        Dim hash As Byte() = sha1.ComputeHash(data)
+        Dim sha256 As New SHA256Managed()
+        Dim hash As Byte() = sha256.ComputeHash(data)
         Using rsa As New RSACryptoServiceProvider()
         '秘密鍵を指定
         rsa.FromXmlString(privateKey)
         ' The hash is computed separately, so the name given to SetHashAlgorithm must match the
-        ' SHA1 used above. Verification must hash the same UTF-8 bytes.
+        ' SHA256 used above. Verification must hash the same UTF-8 bytes.
         Dim rsaFormatter As New RSAPKCS1SignatureFormatter(rsa)
-        'SHA1アルゴリズムを指定
-        rsaFormatter.SetHashAlgorithm("SHA1")
+        'SHA256アルゴリズムを指定
+        rsaFormatter.SetHashAlgorithm("SHA256")
         ' デジタル署名を作成
         Dim signature As Byte() = rsaFormatter.CreateSignature(hash)
         'Base64形式に変換
@@ -436,15 +436,15 @@ EXTGIRI:
         ' バイト列に変換
         Dim data As Byte() = Encoding.UTF8.GetBytes(message)
         ' ハッシュ値を計算する
-        Dim sha1 As New SHA1Managed()
-        Dim hash As Byte() = sha1.ComputeHash(data)
+        Dim sha256 As New SHA256Managed()
+        Dim hash As Byte() = sha256.ComputeHash(data)
         Using rsa As New RSACryptoServiceProvider()
         '公開鍵を指定
         rsa.FromXmlString(publicKey)
         '署名検証の設定をする
         Dim rsaDeformatter As New RSAPKCS1SignatureDeformatter(rsa)
-        'SHA1アルゴリズムを指定
-        rsaDeformatter.SetHashAlgorithm("SHA1")
+        'SHA256アルゴリズムを指定
+        rsaDeformatter.SetHashAlgorithm("SHA256")
         'Base64形式からバイト型配列に変換し、検証する
         Return rsaDeformatter.VerifySignature(hash, Convert.FromBase64String(signature))
         End Using
