@@ -62,15 +62,15 @@ Partial Public Class epsF
         If DBin_outB.DataCustInOut(OLE_CON, "", cust_eps_nameCO0.Text, Format(Now, "yyyy/MM/dd"), 2) = True Then
             SxlmData(3, 0) = "" '資格確認ID
             '資格確認情報レスポンスより
-            SxlmData(4, 0) = DBin_outB.SinsuS_no '被保険者証の記号
+            SxlmData(4, 0) = DBin_outB.SinsuS_no '保険者番号
 
-            SxlmData(5, 0) = DBin_outB.SinsuS_kigou '被保険者証の番号
+            SxlmData(5, 0) = DBin_outB.SinsuS_kigou '被保険者証の記号
             ' The insurance number is split at "_": the part before it goes to row 6 and the part
             ' after it to row 7.
-            SxlmData(6, 0) = Usefle.LeftStrS(DBin_outB.SinsuS_bangou, "_") '枝番
+            SxlmData(6, 0) = Usefle.LeftStrS(DBin_outB.SinsuS_bangou, "_") '被保険者証の番号
 
 
-            SxlmData(7, 0) = Usefle.RightStr(DBin_outB.SinsuS_bangou, "_")
+            SxlmData(7, 0) = Usefle.RightStr(DBin_outB.SinsuS_bangou, "_") '枝番
 
             SxlmData(8, 0) = "aaaa" 'EPC消去フラグ
             SxlmData(9, 0) = "0" '処方情報の数
