@@ -130,11 +130,11 @@ Public Class mainF
         nsipsB.Snsips_kubun = Strings.Left(sender.OwnerItem.Text, 1)
         ' A delete sends SnsipsDelete: the records made with kind D while the prescription is there.
         If nsipsB.Snsips_kubun = "D" Then InsuDataB.SnsipsDelete(InsuDataB.IpresNo) = nsipsB.NSIPS_MAKE(yrCON, drCON, InsuDataB.IpresNo, 0)
-        nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
+        Dim Lsent As Boolean = nsipsB.NSIPS_Connect(yrCON, drCON, InsuDataB.IpresNo, sender.Tag)
         mainB.CloseNewTyouzaiCON(yrCON)
         mainB.CloseNewDrugCON(drCON)
         guideL.Text = If(Len(IniB.Sout_folderNSI) = 0, "NSIPSの出力先フォルダが設定されていません", If(Array.IndexOf(IniB.ItimingNSI, CInt(sender.Tag)) < 0, "このタイミングで送信するNSIPSの出力先はありません",
-            If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " "))))
+            If(Not Lsent, "NSIPS送信できませんでした", If(nsipsB.Serror = "", "NSIPS送信しました", Replace(nsipsB.Serror, vbCrLf, " ")))))
     End Sub
 
     ''' <summary>

@@ -67,7 +67,7 @@ Module nsipsB
                 Else
                     Stxt = NSIPS_MAKE(yr_nsiCON, dr_nsiCON, IpreNo, Ifile)
                 End If
-                If NSIPS_OUT(Stxt, Ifile) = False Then Return Lfunc
+                If Stxt = "" OrElse NSIPS_OUT(Stxt, Ifile) = False Then Return Lfunc
             End If
         Next
         Lfunc = True
@@ -363,6 +363,7 @@ ErrorHandle:
     Public Function NSIPS_OUT(ByVal Stxt_nsips As String, ByVal Ipublication As Integer) As Boolean
         Dim Stmp As String
         Dim sfile As String
+        On Error GoTo ErrorHandle
 
         ' Format(Ipublication + 1, "") adds no padding, so slot 0 writes to SIPS1 and slot 9 to
         ' SIPS10.
