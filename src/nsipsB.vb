@@ -297,11 +297,10 @@ NEXT_FUNKOU:
             ' A prescription record is written for the first RP and again whenever an RP's field 2
             ' differs from the previous RP's. Consecutive RPs with the same field 2 share one
             ' prescription record.
-            If (i = 0 OrElse Sname <> InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i)) Then
-                ' When the first RP has an empty field 2, Sname stays "" and the lookup below uses
-                ' Ldhd_pres_ID instead. Sname must be numeric for CInt; otherwise the error ends
-                ' the build through ErrorHandle.
-                If Sname <> InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i) Then
+            If (i = 0 OrElse InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i - 1) <> InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i)) Then
+                ' An RP with an empty field 2 looks up Ldhd_pres_ID instead. Sname must be numeric
+                ' for CInt; otherwise the error ends the build through ErrorHandle.
+                If InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i) <> "" Then
                     Sname = InsuDataB.Spres_zai(InsuDataB.IpresNO, 2, i)
                 Else
                     Sname = CStr(InsuDataB.Ldhd_pres_ID(InsuDataB.IpresNO))
