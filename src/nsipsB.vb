@@ -532,8 +532,7 @@ ErrorHandle:
             Case Else
                 Spatient(12) = "0"
         End Select
-        ' Cases 0 and 1 set field 13. The later cases replace the field 12 value chosen from the
-        ' insurance kind above.
+        ' Every case sets field 13; field 12 keeps the value chosen from the insurance kind above.
         Select Case InsuDataB.Ipres_kubun(Ino)
             Case 0       '被保険者
                 If InsuB.AcquHokenInsu(InsuDataB.Sinsu_pres_no(Ino)) = 1 Or InsuB.AcquHokenInsu(InsuDataB.Sinsu_pres_no(Ino)) = 3 Or InsuB.AcquHokenInsu(InsuDataB.Sinsu_pres_no(Ino)) = 5 Then
@@ -544,13 +543,13 @@ ErrorHandle:
             Case 1       '被扶養者
                 Spatient(13) = "5"
             Case 2       'その他
-                Spatient(12) = "3"
+                Spatient(13) = "3"
             Case 3       '自費
-                Spatient(12) = "0"
+                Spatient(13) = "0"
             Case 4
-                Spatient(12) = "6"
+                Spatient(13) = "6"
             Case Else
-                Spatient(12) = "0"
+                Spatient(13) = "0"
         End Select
         Select Case InsuDataB.Scust_pres_kubun(Ino)        '18目
             Case "0"
