@@ -1375,7 +1375,7 @@ ErrorHandle:
         ' the RP's field 8, the value Out_Usage writes as 服用回数; an amount of 6 and a field 8 of 3
         ' give 2. With an uneven split the field is left empty, and all other kinds write the
         ' amount itself.
-        If InsuDataB.Spres_zai(Ino, 6, Izai_2) = "内服" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "内服_1" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "一包" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "浸煎" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "湯" Then
+        If InsuDataB.Spres_zai(Ino, 6, Izai_2) = "内服" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "内服_1" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "一包" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "浸煎" Or InsuDataB.Spres_zai(Ino, 6, Izai_2) = "湯薬" Then
             If Val(SnsipsDrug(10)) > 0 Or Val(SnsipsDrug(11)) > 0 Or Val(SnsipsDrug(12)) > 0 Or _
                Val(SnsipsDrug(13)) > 0 Or Val(SnsipsDrug(14)) > 0 Or Val(SnsipsDrug(15)) > 0 Then
                 SnsipsDrug(35) = ""    '1回服用量
