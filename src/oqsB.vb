@@ -685,6 +685,8 @@ Module oqsB
                     End If
                     Ssaki = SlevelText(Ilevel)
                     ' Runs once per level to close: Ihit -2 gives Ilev 0 and -1, so two passes.
+                    ' Each wrapped group but the last joins the text of the level above it, which
+                    ' the next pass wraps in turn.
                     For Ilev = 0 To Ihit + 1 Step -1
                         If Len(SlevelText(Ilevel)) > 0 Then
                             ' The tag wrapped around a level's text is the one recorded in
@@ -693,6 +695,7 @@ Module oqsB
                             SlevelText(Ilevel) = ""
                         End If
                         Ilevel -= 1
+                        If Ilev > Ihit + 1 Then SlevelText(Ilevel) += Ssaki
                     Next
                     SlevelText(Ilevel) += Ssaki
 

@@ -360,6 +360,21 @@ Public Class OqsTests
         Assert.Equal(K = 5, frm.kaoFitLI.Visible)
     End Sub
 
+    ' MakeXml: a row that closes two groups at once keeps the inner group inside the outer one.
+    <Fact>
+    Public Sub NestedGroupsKeptWhenTwoCloseAtOnce()
+        Dim Sfile As String = TestDb.Sdir & "/nested.dat"
+        File.WriteAllLines(Sfile, {"No,L1,L2,L3,L4,L5,L6,L7,Item,Tag,,,,Group,Group,Group,", "0,1,0,0,0,0,0,0,h,Header,,,,-,-,-,",
+            "1,1,1,0,0,0,0,0,a,A,,,,,,,", "2,1,2,0,0,0,0,0,a2,A2,,,,,,,", "3,2,0,0,0,0,0,0,b,Body,,,,-,-,-,", "4,2,1,0,0,0,0,0,c,C,,,,,,,",
+            "5,2,2,0,0,0,0,0,g,G,,,,-,-,-,", "6,2,2,1,0,0,0,0,b1,B1,,,,,,,", "7,2,2,2,0,0,0,0,b2,B2,,,,,,,"})
+        Assert.True(oqsB.ReadXmlMasterXml(Sfile))
+        ReDim oqsB.SxlmData(7, 0)
+        For i As Integer = 0 To 7
+            oqsB.SxlmData(i, 0) = oqsB.SxlmMaster(8, i)
+        Next
+        Assert.Equal("<Header><A>a</A><A2>a2</A2></Header><Body><C>c</C><G><B1>b1</B1><B2>b2</B2></G></Body>", oqsB.MakeXml(0, 7))
+    End Sub
+
     ' AcquKindFtanOQS: the kind (with its outpatient name), 本人/家族 and the burden, from the insurer
     ' (後期高齢: 39 and eight digits), the pre-school flag, the age and the burdens.
     <Theory>
