@@ -1972,10 +1972,10 @@ L0:
         '氏名カナは無視して最初の結果を採用
         Sin_cust_name = LeftStrS(Trim(SlevelData(DIoqs_kou_val("氏名"), Inum)), "_").Replace(" ", "　")
         Scus_birth = DateChangeNum(SlevelData(DIoqs_kou_val("生年月日"), Inum))
-        Sin_address = SlevelData(DIoqs_kou_val("住所"), 0)
-        Sin_insurance = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("保険者番号"), 0))))
-        Sin_kigou_no = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証記号"), 0))))
-        Sin_bangou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証番号"), 0))))
+        Sin_address = SlevelData(DIoqs_kou_val("住所"), Inum)
+        Sin_insurance = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("保険者番号"), Inum))))
+        Sin_kigou_no = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証記号"), Inum))))
+        Sin_bangou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証番号"), Inum))))
 
         OQSCustSyori = False
 

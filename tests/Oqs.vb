@@ -360,6 +360,33 @@ Public Class OqsTests
         Assert.Equal(K = 5, frm.kaoFitLI.Visible)
     End Sub
 
+    ' OQSCustSyori on a record other than the first matches it by that record's own insurance and
+    ' address (花子 by her insurer and birth date), where another patient shares only the birth date.
+    <Fact>
+    Public Sub PatientOfASecondRecordMatchedByItsOwnData()
+        Sql.Exec(IniB.StyouDB_Sien, "INSERT INTO insurances (IN_ID,IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_koufu_date,IN_yuukou_date,IN_syokumu,IN_gendo) VALUES (12,'06139998','','9999',30,'2020/04/01','','',0)",
+            "INSERT INTO insu_custs (IC_custTelID,IC_customer,IC_furigana,IC_distinction,IC_birthdate,IC_kind,IC_kubun,IN_ID,PU_1ID,PU_2ID,PU_3ID,PU_4ID,LO_ID,IC_address,IC_allergy,IC_heiyou,IC_data,IC_mode,IC_quali,IC_flugs) VALUES " &
+            "('0912','田中三郎','ﾀﾅｶ','1','1950/04/01','2','0',12,0,0,0,0,0,'大阪府','','','','2000000000','00000000000000000000',0)")
+        Dim Sres As String = Sin & "/OQSsiquc01res_" & Sday & "0001.xml"
+        Put(Sres, Qual(Hanako))
+        Assert.True(oqsB.ReadResOQS(Sres))
+        Dim Iitem As Integer = oqsB.SlevelData.GetUpperBound(0)
+        ReDim Preserve oqsB.SlevelData(Iitem, 1)
+        For i As Integer = 0 To Iitem
+            oqsB.SlevelData(i, 1) = oqsB.SlevelData(i, 0) : oqsB.SlevelData(i, 0) = ""
+        Next
+        Dim Icall As Integer = 0, Stel As String = ""
+        Dim con = mainB.OpenNewTyouzaiCON()
+        Drive(Sub() oqsB.OQSCustSyori(con, 1),
+            Sub(F)
+                Icall = oqsB.IoqsCall
+                Stel = InsuDataB.Scust_pres_tel(InsuDataB.IpresNo)
+                F.Close()
+            End Sub)
+        mainB.CloseNewTyouzaiCON(con)
+        Assert.Equal({"3", "0901"}, {CStr(Icall), Stel})
+    End Sub
+
     ' MakeXml: a row that closes two groups at once keeps the inner group inside the outer one.
     <Fact>
     Public Sub NestedGroupsKeptWhenTwoCloseAtOnce()
