@@ -1741,9 +1741,9 @@ L0:
                            CustDataF.cust_kindCO.Text, Sin1, Sin2, CustDataF.insu_futanT.Text)
 
             Sin1 = ""
-            If SlevelData(DIoqs_kou_val("本人・家族の別"), Inum) = "本人" Then
+            If Sin2 = "本人" Then
                 CustDataF.kubunRB0.Checked = True
-            ElseIf SlevelData(DIoqs_kou_val("本人・家族の別"), Inum) = "家族" Then
+            ElseIf Sin2 = "家族" Then
                 CustDataF.kubunRB1.Checked = True
             End If
 

@@ -302,6 +302,15 @@ Public Class OqsTests
         Assert.Equal({"山田花子", "30", "高齢者7割外来", "2024/04/01", "一般", "R0901"}, {D.cust_nameT.Text, D.insu_futanT.Text, D.cust_kindCO.Text, D.insu_koufuT.Text, D.limit_appCO.Text, D.referrenceT.Text})
         Assert.True(D.distiRB1.Checked)
         D.Close()
+
+        ' With no patient loaded the form is filled from the reply alone, 本人 from its code 1.
+        Dim Sfile As String = TestDb.Sdir & "/OQSsiquc01res_" & Sday & "0001.xml"
+        Put(Sfile, Qual(Hanako))
+        Assert.True(oqsB.ReadResOQS(Sfile))
+        oqsB.CustTextOQS(0, 1)
+        D = 調剤支援v16.My.MyProject.Forms.CustDataF
+        Assert.Equal({"山田花子", "True"}, {D.cust_nameT.Text, CStr(D.kubunRB0.Checked)})
+        D.Close()
     End Sub
 
     ' A reply whose result status is an error (2), read from oqsCustF's in list, fills nothing and
