@@ -2159,8 +2159,8 @@ err0:
         SsetKigou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証記号"), Inum))))
         SsetBangou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証番号"), Inum)))) & "_" &
                       ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証枝番"), Inum)))) '保険
-        SsetKoufu = (SlevelData(DIoqs_kou_val("被保険者証交付年月日"), Inum))
-        SsetYuukou = SlevelData(DIoqs_kou_val("被保険者証有効終了年月日"), Inum)
+        SsetKoufu = DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証交付年月日"), Inum))
+        SsetYuukou = DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証有効終了年月日"), Inum))
         SsetKind = ""
         SsetKubun = ""
         SsetHutan1 = ""
@@ -2325,8 +2325,8 @@ err0:
             SsetKigou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証記号"), Inum))))
             SsetBangou = ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証番号"), Inum)))) & "_" &
                          ClearKaigyou(ClearSpace(ChrCnd(SlevelData(DIoqs_kou_val("被保険者証枝番"), Inum)))) '保険
-            SsetKoufu = (SlevelData(DIoqs_kou_val("被保険者証交付年月日"), 0))
-            SsetYuukou = SlevelData(DIoqs_kou_val("被保険者証有効終了年月日"), 0)
+            SsetKoufu = DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証交付年月日"), Inum))
+            SsetYuukou = DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証有効終了年月日"), Inum))
 
             Dim SsetHutan As String = ""
             Call AcquKindFtanOQS(SlevelData(DIoqs_kou_val("保険者番号"), Inum), DateChangeNum(SlevelData(DIoqs_kou_val("生年月日"), Inum)), SlevelData(DIoqs_kou_val("未就学区分"), Inum),
@@ -2395,7 +2395,7 @@ err0:
                                      InsuDataB.Scust_pres_otc_heiyou(IpresNo), InsuDataB.Scust_pres_fukusayou(IpresNo), InsuDataB.Scust_pres_taisitu(IpresNo),
                                      InsuDataB.Scust_pres_comment(IpresNo), InsuDataB.Scust_pres_yakkyoku(IpresNo), InsuDataB.Scust_pres_kakari_ya(IpresNo), SsetTime, Ssetdaylimit,
                                      Ssettool, InsuDataB.Scust_pres_reference(IpresNo), InsuDataB.Scust_pres_memo(IpresNo),
-                                     SsetInsu, SsetKigou, SsetBangou, DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証交付年月日"), Inum)), DateChangeNum(SlevelData(DIoqs_kou_val("被保険者証有効終了年月日"), Inum)), SsetHutan1, "",
+                                     SsetInsu, SsetKigou, SsetBangou, SsetKoufu, SsetYuukou, SsetHutan1, "",
                                      InsuDataB.Sinsu_pres_syoku(IpresNo), InsuDataB.Sgen_pres_No(IpresNo), InsuDataB.Sgen_pres_kubun(IpresNo), Format(InsuDataB.Igen_pres_wari(IpresNo)),
                                      Format(InsuDataB.Lgen_pres_kin(IpresNo)), InsuDataB.Spub1_pres_No(IpresNo), InsuDataB.Spub1_pres_zyukyu(IpresNo),
                                      Format(InsuDataB.Ipub1_pres_futan(IpresNo)), InsuDataB.Spub1_pres_nini(IpresNo), Format(InsuDataB.Lpub1_pres_zyou(IpresNo)),

@@ -256,8 +256,8 @@ Public Class OqsTests
             End Sub, Answer("OK"))
         Assert.Equal({4}, {Icall(1)})
         Assert.True(Bshown(1))
-        Assert.Equal({"1990/01/01|2290010000|06130001|AB|777_02|30"}, Sql.Rows(IniB.StyouDB_Sien,
-            "SELECT IC_birthdate,IC_mode,IN_insurance,IN_kigou,IN_bangou,IN_rate FROM insu_custs c, insurances i WHERE i.IN_ID=c.IN_ID AND IC_customer='鈴木一郎'"))
+        Assert.Equal({"1990/01/01|2290010000|06130001|AB|777_02|30|2024/04/01"}, Sql.Rows(IniB.StyouDB_Sien,
+            "SELECT IC_birthdate,IC_mode,IN_insurance,IN_kigou,IN_bangou,IN_rate,IN_koufu_date FROM insu_custs c, insurances i WHERE i.IN_ID=c.IN_ID AND IC_customer='鈴木一郎'"))
         Assert.Contains("鈴木一郎", frm.cons_custCO0.Items.Cast(Of String)())
     End Sub
 
