@@ -533,19 +533,22 @@ Module oqsB
                     MsgBox(ex.Message)
                 Catch ex As System.IO.IOException
                     ' The writer may still hold the file when the event fires, so the same steps
-                    ' are tried once more.
+                    ' are tried once more; a second failure is shown as the last Catch does.
                     System.Windows.Forms.Application.DoEvents()
-
-                    If My.Computer.FileSystem.FileExists(Sin_filename) Then
-                    Else
-                        Exit Sub
-                    End If
-                    If ReadResOQS(Sin_filename) Then
-                    Else
-                        Exit Sub
-                    End If
-                    My.Computer.FileSystem.CopyFile(Sin_filename, mainB.SinfoDir & "\OQSbackup\" & Format(Now(), "yyyyMM") & RightStr(Sin_filename, IniB.Sin_folderOQS), True)
-                    My.Computer.FileSystem.DeleteFile(Sin_filename)
+                    Try
+                        If My.Computer.FileSystem.FileExists(Sin_filename) Then
+                        Else
+                            Exit Sub
+                        End If
+                        If ReadResOQS(Sin_filename) Then
+                        Else
+                            Exit Sub
+                        End If
+                        My.Computer.FileSystem.CopyFile(Sin_filename, mainB.SinfoDir & "\OQSbackup\" & Format(Now(), "yyyyMM") & RightStr(Sin_filename, IniB.Sin_folderOQS), True)
+                        My.Computer.FileSystem.DeleteFile(Sin_filename)
+                    Catch ex2 As Exception
+                        MsgBox(ex2.Message)
+                    End Try
                 Catch ex As System.UnauthorizedAccessException
                     '対象ファイルをアクセス中
                 Catch ex As Exception

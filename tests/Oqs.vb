@@ -369,6 +369,22 @@ Public Class OqsTests
         Assert.Equal(K = 5, frm.kaoFitLI.Visible)
     End Sub
 
+    ' The watcher's handler on a reply that its writer still holds: the second try fails too, and
+    ' the failure is shown, the reply left in place and the watch ended.
+    <Fact>
+    Public Sub ReplyStillHeldByItsWriterIsShown()
+        oqsB.Ssiquc01OutFilename = Sout & "/OQSsiquc01req_" & Sday & "0042.xml"
+        Dim Sres As String = Sin & "/OQSsiquc01res_" & Sday & "0042.xml"
+        Put(Sres, Qual(Hanako))
+        oqsB.FileCheckStartOQS(Sin)
+        Using Fs As New FileStream(Sres, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Drive(Sub() oqsB.oqsFSW_Changed(Nothing, New FileSystemEventArgs(WatcherChangeTypes.Created, Sin, Path.GetFileName(Sres))), Answer("OK"))
+        End Using
+        Assert.Single(Said)
+        Assert.True(File.Exists(Sres))
+        Assert.Null(oqsB.oqsFSW)
+    End Sub
+
     ' OQSCustSyori on a record other than the first matches it by that record's own insurance and
     ' address (花子 by her insurer and birth date), where another patient shares only the birth date.
     <Fact>
