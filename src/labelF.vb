@@ -892,19 +892,21 @@ Public Class labelF
                     Next
                     ' The template named after the row's 用法 text is loaded into labelRT. This
                     ' replaces whatever the user had in the editor. If the file is missing, the
-                    ' cells stay marked but nothing is printed for this row.
+                    ' cells stay marked but nothing is printed for this row; its count still
+                    ' advances over them, as RichBoxPrint would advance it.
                     If My.Computer.FileSystem.FileExists(mainB.SinfoDir & "\Label\rtf\" & DX_yakutaiF.y_youhouT(i).Text & ".rtf") = True Then
                         labelRT.LoadFile(mainB.SinfoDir & "\Label\rtf\" & DX_yakutaiF.y_youhouT(i).Text & ".rtf")
                         RichBoxPrint(e, Ilbl_count)
                     Else
                         MsgBox(DX_yakutaiF.y_youhouT(i).Text & ".rtf が見つかりません")
+                        Ilbl_count = ibuncount
                     End If
                     ' The bottom-right cell being marked means this sheet is full, so the page
                     ' must end here.
                     If OBlabelL(UBound(OBlabelL), UBound(OBlabelL, 2)).BackColor = Color.FromArgb(255, 0, 0, 255) Then
-                        ' Ilbl_count was advanced ByRef by RichBoxPrint. It equals the quantity
-                        ' only when the whole row fit on this sheet. Otherwise the same row
-                        ' continues on the next page, starting at (0,0).
+                        ' Ilbl_count was advanced ByRef by RichBoxPrint, or set above for a missing
+                        ' template. It equals the quantity only when the whole row fit on this
+                        ' sheet. Otherwise the same row continues on the next page, starting at (0,0).
                         If Ilbl_count = itaiibn Then
                             Ibun_ch_count += 1
                             Ilbl_count = 0

@@ -43,9 +43,21 @@ Public Class LabelsTests
         Next
     End Sub
 
-    Private Shared Function Pages(ByVal b As ToolStripButton) As Bitmap()
+    ' A preview that ends the job after Imax pages, so that a job that never ends fails instead of hanging.
+    Private Class PageLimit
+        Inherits PreviewPrintController
+        Public Imax As Integer
+        Private Ipage As Integer
+        Public Overrides Sub OnEndPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs)
+            MyBase.OnEndPage(document, e)
+            Ipage += 1
+            e.Cancel = Ipage >= Imax
+        End Sub
+    End Class
+
+    Private Shared Function Pages(ByVal b As ToolStripButton, Optional ByVal Imax As Integer = 10) As Bitmap()
         Assert.True(PrinterSettings.InstalledPrinters.Count > 0, "no printer (cups, printer-driver-cups-pdf)")
-        Dim pc As New PreviewPrintController
+        Dim pc As New PageLimit With {.Imax = Imax}
         mainB.PrinDocu.PrintController = pc
         b.PerformClick()
         Return pc.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).ToArray()
@@ -287,6 +299,13 @@ Public Class LabelsTests
         Assert.Equal(2, p.Length)
         Assert.True(Cell65(p(0), 4, 12) > 0 And Cell65(p(1), 2, 0) > 0)
         Assert.Equal(0, Cell65(p(1), 3, 0) + Cell65(p(1), 0, 1))
+        ' Without its template the row still ends after its 68 cells, on the second page.
+        File.Delete(mainB.SinfoDir & "/Label/rtf/1日1回朝食後.rtf")
+        Mark(f, 0, 0)
+        Dialogs.Answer("OK", "OK", "OK")
+        p = Pages(f.ts_print_taiB, 3)
+        Dialogs.Answer()
+        Assert.Equal(2, p.Length)
     End Sub
 
     ' PrintFontLen shrinks the font until the text fits the width; PrintFontDel cuts characters
