@@ -731,6 +731,7 @@ Public Class labelF
                     End If
                 End If
             Catch ex As Exception
+                RemoveHandler mainB.PrinDocu.PrintPage, AddressOf LabelPrint
                 MessageBox.Show(ex.Message())
                 MsgBox("ラベルの印刷に失敗しました。")
             End Try
@@ -812,6 +813,7 @@ Public Class labelF
                     End If
                 End If
             Catch ex As Exception
+                RemoveHandler mainB.PrinDocu.PrintPage, AddressOf LabelSparePrint
                 MessageBox.Show(ex.Message())
                 MsgBox("ラベルの印刷に失敗しました。")
             End Try

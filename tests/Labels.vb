@@ -63,6 +63,21 @@ Public Class LabelsTests
         Return pc.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).ToArray()
     End Function
 
+    ' A print that fails for want of a printer draws nothing, and leaves nothing of the job on the
+    ' shared document: printing it afterwards gives a blank page.
+    Private Shared Sub FailedPrintLeavesNothing(ByVal b As ToolStripButton)
+        Dim Sprinter As String = mainB.PrinDocu.PrinterSettings.PrinterName
+        mainB.PrinDocu.PrinterSettings.PrinterName = ""
+        Dialogs.Answer("OK", "OK")
+        Assert.Empty(Pages(b))
+        Assert.Equal("ラベルの印刷に失敗しました。", Dialogs.Shown.Last())
+        mainB.PrinDocu.PrinterSettings.PrinterName = Sprinter
+        Dim pc As New PreviewPrintController
+        mainB.PrinDocu.PrintController = pc
+        mainB.PrinDocu.Print()
+        Assert.Equal(0, Ink(pc.GetPreviewPageInfo()(0).Image, 0, 0, 200, 280))
+    End Sub
+
     ' The pixel columns that hold ink in a rectangle given in millimetres.
     Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single) As Integer
         Dim n As Integer = 0
@@ -188,6 +203,7 @@ Public Class LabelsTests
         Assert.True(Cell65(p(0), 1, 0) > Cell65(p(0), 0, 1) * 1.5)
         Assert.True(Cell65(p(0), 0, 0) > 0)
         Assert.Equal(0, Cell65(p(0), 1, 1))
+        FailedPrintLeavesNothing(f.ts_printB)
         f.ts_print_turnCO.Text = "横向き印刷"
         p = Pages(f.ts_printB)
         Assert.True(p(0).Width > p(0).Height)
@@ -275,6 +291,7 @@ Public Class LabelsTests
         Assert.Single(p)
         Assert.True(Cell65(p(0), 3, 0) > 0 And Cell65(p(0), 4, 0) > 0 And Cell65(p(0), 0, 1) > 0)
         Assert.Equal(0, Cell65(p(0), 1, 1) + Cell65(p(0), 2, 0))
+        FailedPrintLeavesNothing(f.ts_print_taiB)
     End Sub
 
     ' A page ends at the sheet's last cell: dosage labels go on at the first cell of the next page,
