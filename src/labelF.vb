@@ -399,6 +399,7 @@ Public Class labelF
     End Sub
 
     Private Sub rtfLI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtfLI.Click
+        If rtfLI.SelectedItem Is Nothing Then Exit Sub
         labelRT.LoadFile(mainB.SinfoDir & "\Label\rtf\" & rtfLI.SelectedItem & ".rtf")
         rtf_nameT.Text = rtfLI.SelectedItem
     End Sub

@@ -138,6 +138,10 @@ Public Class LabelsTests
         f.rtf_delB.PerformClick()
         Assert.False(File.Exists(Sfile))
         Assert.DoesNotContain(Sitem, f.rtfLI.Items.Cast(Of String))
+        ' A click on the list with no name chosen opens nothing.
+        f.rtfLI.ClearSelected()
+        Click(f.rtfLI)
+        Assert.Equal("Rx *", f.labelRT.Text.TrimEnd())
         f.ts_print_turnCO.Text = "横向き印刷"
         f.Close()
         f = OpenLabel()
