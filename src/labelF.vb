@@ -291,9 +291,11 @@ Public Class labelF
 
     ''' <summary>
     ''' Copies the formatting at the selection into the toolbar. BchangeFlug is set for the duration
-    ''' so the change handlers do not apply those values back to the text.
+    ''' so the change handlers do not apply those values back to the text. A selection of several
+    ''' fonts has no SelectionFont and leaves the toolbar as it is.
     ''' </summary>
     Private Sub labelRT_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles labelRT.MouseDown
+        If labelRT.SelectionFont Is Nothing Then Exit Sub
         BchangeFlug = True
         ts_fontCO.Text = labelRT.SelectionFont.Name
         ts_font_sizeCO.Text = labelRT.SelectionFont.Size

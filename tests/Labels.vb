@@ -135,6 +135,15 @@ Public Class LabelsTests
         f.labelRT.Select(0, 1)
         Assert.True(f.labelRT.SelectionFont.Bold)
         Assert.Equal(Color.Red.ToArgb, f.labelRT.SelectionColor.ToArgb)
+        ' A mouse-down on a selection of two fonts (it has no one SelectionFont) leaves the toolbar working.
+        f.labelRT.Select(2, 2)
+        f.labelRT.SelectionFont = New Font("ＭＳ ゴシック", 14)
+        f.labelRT.Select(1, 2)
+        GetType(labelF).GetMethod("labelRT_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.labelRT, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        f.labelRT.Select(0, 1)
+        f.ts_font_sizeCO.SelectedItem = 20
+        Assert.Equal(20, f.labelRT.SelectionFont.Size)
+        f.ts_font_sizeCO.SelectedItem = 14
         f.rtf_delB.PerformClick()
         Assert.False(File.Exists(Sfile))
         Assert.DoesNotContain(Sitem, f.rtfLI.Items.Cast(Of String))
