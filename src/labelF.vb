@@ -421,6 +421,10 @@ Public Class labelF
         Dim Sdata As String = ""
         Dim Srireki As String = ""
 
+        ' Nothing is saved while a box is not a number (emptied by label_clearB, for one).
+        For Each t As TextBox In New TextBox() {tack_setT0, tack_setT1, tack_setT2, tack_setT3, tack_setT4, tack_setT5, tack_setT6, tack_setT7, tack_setT8}
+            If IsNumeric(t.Text) = False Then Exit Sub
+        Next
         ' DataYomi copies the text boxes into the fields first. The record's fields 0 to 9 are
         ' written in the order LabelFormRead reads them back, and a trailing comma ends the
         ' record.

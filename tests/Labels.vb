@@ -182,6 +182,11 @@ Public Class LabelsTests
         Assert.Equal(3, Cells(f).GetUpperBound(1))
         f.label_delB.PerformClick()
         Assert.DoesNotContain("試験12面", f.labelLI.Items.Cast(Of String))
+        ' Saving the emptied boxes writes no record.
+        Dim Sform As String = File.ReadAllText(mainB.SinfoDir & "/Label/label/Form.dat")
+        f.label_clearB.PerformClick()
+        f.label_saveB.PerformClick()
+        Assert.Equal(Sform, File.ReadAllText(mainB.SinfoDir & "/Label/label/Form.dat"))
     End Sub
 
     ' A click toggles one cell; a shift-click marks the rectangle from the last click, either way.
