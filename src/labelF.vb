@@ -1132,7 +1132,7 @@ Public Class labelF
             ' about 11.05.
             SIsize = SIh / 42.3
             Smozi = DX_yakutaiF.y_zaiT(Iyouyou_id).Text
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 Smozi2 = "内用薬"
                 myPen.Color = Color.FromArgb(255, 0, 0, 200)
@@ -1156,7 +1156,7 @@ Public Class labelF
             lupy += 8 * SIsize
             .DrawLine(myPen, (2 * SIsize) + SIx, lupy + SIy, (SIw - (2 * SIsize)) + SIx, lupy + SIy)
             lupy += (1 * SIsize)
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(0))
             ElseIf Smozi = "屯服" Then
@@ -1172,7 +1172,7 @@ Public Class labelF
             .DrawString(Smozi2, sifont, myBrush, tmpSI_x, K3SI_y)
             lupy += 7 * SIsize
 
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(1))
             ElseIf Smozi = "屯服" Then
@@ -1187,7 +1187,7 @@ Public Class labelF
             K3SI_y = lupy + SIy
             .DrawString(Smozi2, sifont, myBrush, tmpSI_x, K3SI_y)
             lupy += 7.6 * SIsize
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(2))
             ElseIf Smozi = "屯服" Then
@@ -1195,7 +1195,7 @@ Public Class labelF
             Else
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_gai(2))
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 Smozi2 = DX_yakutaiF.y_suuT(Iyouyou_id).Text & "日分"
             ElseIf Smozi = "屯服" Then
@@ -1210,7 +1210,7 @@ Public Class labelF
             K3SI_y = lupy + SIy
             .DrawString(Smozi2, sifont, myBrush, tmpSI_x, K3SI_y)
             lupy += 8 * SIsize
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(5))
             ElseIf Smozi = "屯服" Then
@@ -1292,7 +1292,7 @@ err1:
                 lupy += 3 * SIsize
             End If
             Smozi = DX_yakutaiF.y_zaiT(Iyouyou_id).Text
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 Smozi2 = "内用薬"
                 myPen.Color = Color.FromArgb(255, 0, 0, 200)
@@ -1319,7 +1319,7 @@ err1:
             Else
                 lupy += 3 * SIsize
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(0))
             ElseIf Smozi = "屯服" Then
@@ -1338,7 +1338,7 @@ err1:
             Else
                 lupy += 8 * SIsize
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(1))
             ElseIf Smozi = "屯服" Then
@@ -1376,7 +1376,7 @@ err1:
             Else
                 lupy += 9 * SIsize
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(2))
             ElseIf Smozi = "屯服" Then
@@ -1384,7 +1384,7 @@ err1:
             Else
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_gai(2))
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 Smozi2 = DX_yakutaiF.y_suuT(Iyouyou_id).Text & "日分"
             ElseIf Smozi = "屯服" Then
@@ -1399,7 +1399,7 @@ err1:
             .DrawString(Smozi2, sifont, myBrush, tmpSI_x, K3SI_y)
             If memori_B = True Then
                 lupy += 9 * SIsize
-                If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+                If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                         Or Smozi = "内滴" Or Smozi = "浸煎" Then
                     myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(1))
                 ElseIf Smozi = "屯服" Then
@@ -1432,7 +1432,7 @@ err1:
             Else
                 lupy += 3 * SIsize
             End If
-            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯" _
+            If Smozi = "内服" Or Smozi = "一包" Or Smozi = "内服_1" Or Smozi = "湯薬" _
                     Or Smozi = "内滴" Or Smozi = "浸煎" Then
                 myBrush.Color = ColorTranslator.FromOle(IniB.Lcolor_nai(5))
             ElseIf Smozi = "屯服" Then

@@ -89,6 +89,18 @@ Public Class LabelsTests
         Return n
     End Function
 
+    ' The pixels of the external-use red (200, 0, 0) in a rectangle given in millimetres.
+    Private Shared Function Red(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single) As Integer
+        Dim n As Integer = 0
+        For px As Integer = x * 96 / 25.4 To (x + w) * 96 / 25.4
+            For py As Integer = y * 96 / 25.4 To (y + h) * 96 / 25.4
+                Dim c As Color = bmp.GetPixel(px, py)
+                If c.R > 150 And c.G < 80 And c.B < 80 Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
     ' Ink in cell (i, j) of the 65面 sheet, portrait.
     Private Shared Function Cell65(ByVal bmp As Bitmap, ByVal i As Integer, ByVal j As Integer) As Integer
         Return Ink(bmp, 4.9 + 40.6 * i, 13.2 + 21.25 * j, 38.1, 21.25)
@@ -296,6 +308,10 @@ Public Class LabelsTests
         Assert.Single(p)
         Assert.True(Cell65(p(0), 1, 0) > 0 And Cell65(p(0), 2, 0) > 0)
         Assert.Equal(0, Cell65(p(0), 3, 0) + Cell65(p(0), 1, 1))
+        ' A 湯薬 row is an internal medicine too: no external-use red in its label.
+        y.y_zaiT(0).Text = "湯薬"
+        Assert.Equal(0, Red(Pages(f.ts_print_taiB)(0), 4.9 + 40.6, 13.2, 38.1, 21.25))
+        y.y_zaiT(0).Text = "内服"
         mainB.NoPrivate = False
         Dim Plicensed() As Bitmap = Pages(f.ts_print_taiB)
         mainB.NoPrivate = True
