@@ -78,24 +78,14 @@ Public Class LabelsTests
         Assert.Equal(0, Ink(pc.GetPreviewPageInfo()(0).Image, 0, 0, 200, 280))
     End Sub
 
-    ' The pixel columns that hold ink in a rectangle given in millimetres.
-    Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single) As Integer
-        Dim n As Integer = 0
-        For px As Integer = x * 96 / 25.4 To (x + w) * 96 / 25.4
-            For py As Integer = y * 96 / 25.4 To (y + h) * 96 / 25.4
-                If bmp.GetPixel(px, py).GetBrightness() < 0.9 Then n += 1 : Exit For
-            Next
-        Next
-        Return n
-    End Function
-
-    ' The pixels of the external-use red (200, 0, 0) in a rectangle given in millimetres.
-    Private Shared Function Red(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single) As Integer
+    ' The pixel columns that hold ink (or, given Fpixel, a pixel it takes) in a rectangle given in
+    ' millimetres.
+    Private Shared Function Ink(ByVal bmp As Bitmap, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, Optional ByVal Fpixel As Func(Of Color, Boolean) = Nothing) As Integer
         Dim n As Integer = 0
         For px As Integer = x * 96 / 25.4 To (x + w) * 96 / 25.4
             For py As Integer = y * 96 / 25.4 To (y + h) * 96 / 25.4
                 Dim c As Color = bmp.GetPixel(px, py)
-                If c.R > 150 And c.G < 80 And c.B < 80 Then n += 1
+                If If(Fpixel Is Nothing, c.GetBrightness() < 0.9, Fpixel(c)) Then n += 1 : Exit For
             Next
         Next
         Return n
@@ -310,7 +300,7 @@ Public Class LabelsTests
         Assert.Equal(0, Cell65(p(0), 3, 0) + Cell65(p(0), 1, 1))
         ' A 湯薬 row is an internal medicine too: no external-use red in its label.
         y.y_zaiT(0).Text = "湯薬"
-        Assert.Equal(0, Red(Pages(f.ts_print_taiB)(0), 4.9 + 40.6, 13.2, 38.1, 21.25))
+        Assert.Equal(0, Ink(Pages(f.ts_print_taiB)(0), 4.9 + 40.6, 13.2, 38.1, 21.25, Function(c) c.R > 150 And c.G < 80 And c.B < 80))
         y.y_zaiT(0).Text = "内服"
         mainB.NoPrivate = False
         Dim Plicensed() As Bitmap = Pages(f.ts_print_taiB)
